@@ -5,7 +5,7 @@ Module KontrolaLekce1
     ''' exercise number returns DefiniceExcel.chyba. Any exception, such as a missing sheet or text
     ''' in a numeric cell, is swallowed, so the result stays "".
     ''' </summary>
-    Function Kontrola1(ByVal CisloUkolu As Integer, ByVal mujbook) As String
+    Function Kontrola1(ByVal CisloUkolu As Integer, ByVal mujbook As Object) As String
 
         Kontrola1 = ""
 

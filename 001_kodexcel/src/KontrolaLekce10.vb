@@ -3,7 +3,7 @@ Module KontrolaLekce10
     ''' <summary>
     ''' mujbook is untyped, so every Excel member below is resolved late at run time.
     ''' </summary>
-    Function Kontrola10(ByVal CisloUkolu As Integer, ByVal mujbook) As String
+    Function Kontrola10(ByVal CisloUkolu As Integer, ByVal mujbook As Object) As String
         Dim vysledek As String = ""
 
         ' Any exception (a missing sheet name, fewer than seven sheets, a name shorter than four

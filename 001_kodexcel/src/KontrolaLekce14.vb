@@ -5,7 +5,7 @@ Module KontrolaLekce14
     ''' swallowed and also yields an empty string. An unknown task number yields
     ''' DefiniceExcel.chyba. mujbook is late-bound, so every member access is resolved at run time.
     ''' </summary>
-    Function Kontrola14(ByVal CisloUkolu As Integer, ByVal mujbook) As String
+    Function Kontrola14(ByVal CisloUkolu As Integer, ByVal mujbook As Object) As String
         'Ověření jestli je vytvořena tabulka
         Dim strx As String = ""
         Try

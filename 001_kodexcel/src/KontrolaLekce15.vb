@@ -12,7 +12,7 @@ Module KontrolaLekce15
     ''' Returns "Ano" only when the task's check passes. A failed check or any Excel error gives an
     ''' empty string, and an unknown task number gives DefiniceExcel.chyba.
     ''' </summary>
-    Function Kontrola15(ByVal CisloUkolu As Integer, ByVal mujbook) As String
+    Function Kontrola15(ByVal CisloUkolu As Integer, ByVal mujbook As Object) As String
         Dim vysledek_testu As String = ""
 
         Try

@@ -6,7 +6,7 @@ Module KontrolaLekce2
     ''' task number. Any exception is swallowed, so a COM error also yields "". mujbook is
     ''' late-bound, so member names are resolved only at run time.
     ''' </summary>
-    Public Function Kontrola2(ByVal CisloUkolu As Integer, mujbook) As String
+    Public Function Kontrola2(ByVal CisloUkolu As Integer, mujbook As Object) As String
         Kontrola2 = ""
 
         Dim width_c As Object

@@ -4,7 +4,7 @@ Module KontrolaLekce4
     ''' Returns "Ano" only when the task's check passes and "" otherwise. mujbook is late bound, so
     ''' every Sheets/Range call resolves at run time and a missing sheet or bad member throws.
     ''' </summary>
-    Public Function Kontrola4(ByVal CisloUkolu As Integer, ByVal mujbook) As String
+    Public Function Kontrola4(ByVal CisloUkolu As Integer, ByVal mujbook As Object) As String
         ' Each case assigns only as its last step, so a check that fails or throws leaves this "".
         Kontrola4 = ""
         Dim formulace As String

@@ -5,7 +5,7 @@ Module KontrolaLekce7
     ''' and property is resolved at run time, and a missing sheet or absent member only shows up as
     ''' an exception that the Catch below swallows.
     ''' </summary>
-    Function Kontrola7(ByVal CisloUkolu As Integer, ByVal mujbook) As String
+    Function Kontrola7(ByVal CisloUkolu As Integer, ByVal mujbook As Object) As String
         Dim vratka As String = "" ' pokud bude vše ok, funkce vrací prázdný řetězec
         Dim cnt As Integer
         Try

@@ -3,7 +3,7 @@ Module KontrolaLekce11
     ''' Grades one step of the lesson against the open presentation mojepres, which is late bound.
     ''' Returns "Ano" when the step is done and "" otherwise.
     ''' </summary>
-    Public Function Kontrola11(CisloUkolu As Integer, mojepres) As String
+    Public Function Kontrola11(CisloUkolu As Integer, mojepres As Object) As String
         ' Start as not done, so any check that fails or throws leaves "".
         Kontrola11 = ""
         ' Every error, such as a missing third slide or no open window, is swallowed by the empty

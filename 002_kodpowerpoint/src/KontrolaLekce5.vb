@@ -4,7 +4,7 @@ Module KontrolaLekce5
     ''' time. A misspelt member name fails only when that case runs, and the Catch below turns that
     ''' failure into an empty result.
     ''' </summary>
-    Public Function Kontrola5(ByVal CisloUkolu As Integer, ByVal mojepres) As String
+    Public Function Kontrola5(ByVal CisloUkolu As Integer, ByVal mojepres As Object) As String
 
         ' Only "Ano" counts as a passed task. The empty string stays the result whenever a check
         ' fails or an exception is caught.
