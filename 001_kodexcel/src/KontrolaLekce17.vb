@@ -105,7 +105,7 @@ Module KontrolaLekce17
                 Case Else
                     ' Task numbers outside 1 to 10 return chyba instead of "", so callers can tell
                     ' them apart from an unmet task.
-                    Kontrola17 = chyba
+                    Kontrola17 = DefiniceExcel.chyba
             End Select
         Catch ex As Exception
         End Try

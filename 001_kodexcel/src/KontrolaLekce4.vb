@@ -92,7 +92,7 @@ Module KontrolaLekce4
                     ' Both totals are required, and either one missing fails the task.
                     If _Funkce.Porovnej_formula(mujbook.Sheets("Kalkulace").Range("K25").Formula, "=SUM(K5:K24)") And _Funkce.Porovnej_formula(mujbook.Sheets("Kalkulace").Range("L25").Formula, "=SUM(L5:L24)") Then Kontrola4 = "Ano"
                 Case Else
-                    Kontrola4 = chyba
+                    Kontrola4 = DefiniceExcel.chyba
             End Select
         Catch
         End Try

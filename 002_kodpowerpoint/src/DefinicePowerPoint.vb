@@ -38,8 +38,9 @@ Public Class DefinicePowerPoint
         Dim function_result As Integer
 
         ' With a buffer size of 0 the call returns the length the value needs, and 0 means the
-        ' lookup failed.
-        function_result = GetLocaleInfo(iLCID, LOCALE_IMEASURE, Nothing, 0)
+        ' lookup failed. The buffer is an empty string rather than Nothing, which Mono cannot
+        ' pass as a String buffer.
+        function_result = GetLocaleInfo(iLCID, LOCALE_IMEASURE, "", 0)
 
         If function_result = 0 Then Throw New System.Exception("Could not get metric information")
 

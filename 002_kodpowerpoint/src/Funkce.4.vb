@@ -3,7 +3,7 @@ Imports System
 Imports System.Windows.Forms
 
 
-Module Funkce
+Partial Module Funkce
     
     ' Ponechá ve SlideMaster jen zadaný počet objektů daného typu, přebývající objekty odstraní.
     ' Funkce vrací počet ponechaných objektů daného typu.

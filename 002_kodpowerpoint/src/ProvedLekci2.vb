@@ -149,7 +149,7 @@ Module ProvedLekci2
                     ' shown in that font.
                     mojepres.Slides(2).Shapes(2).TextFrame.TextRange.ParagraphFormat.Bullet.Font.Name = "Wingdings"
 
-                    mojepres.Slides(2).Shapes(2).TextFrame.TextRange.ParagraphFormat.Bullet.Character = Chr(164)
+                    mojepres.Slides(2).Shapes(2).TextFrame.TextRange.ParagraphFormat.Bullet.Character = 164
 
                     prejdi_na_snimek(2, mojepres)
 

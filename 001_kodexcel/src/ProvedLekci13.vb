@@ -1,0 +1,7 @@
+Module ProvedLekci13
+    ''' <summary>
+    ''' The lesson defines no step, so no task number changes the workbook.
+    ''' </summary>
+    Public Sub Proved13(ByVal CisloUkolu As Integer, ByVal mujbook As Object)
+    End Sub
+End Module
