@@ -32,9 +32,11 @@ Public Class DefiniceExcel
 
     'API funkce pro vytvoření seznamu oken
     Public Declare Function GetDesktopWindow Lib "user32" () As IntPtr
+    ' lpsz2 is passed as a plain input string, so that Nothing (any window title) reaches the call
+    ' as a null pointer on every runtime.
     Public Declare Function FindWindowEx Lib "user32" Alias _
         "FindWindowExA" (ByVal hWnd1 As IntPtr, ByVal hWnd2 As IntPtr, _
-            ByVal lpsz1 As String, ByVal lpsz2 As String) As IntPtr
+            ByVal lpsz1 As String, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpsz2 As String) As IntPtr
 
     'API funkce pro získání délky textu okna
     Private Declare Function GetWindowTextLength Lib "user32" _

@@ -7,7 +7,7 @@ Namespace Microsoft.Office.Interop.Excel
     <ProgId("Excel.Application"), ComVisible(True)>
     Partial Public Class Application
         Private ReadOnly _workbooks As Workbooks
-        Private _customLists As New List(Of Object())
+        Private ReadOnly _customLists As New List(Of Object())
         Private _quit As Boolean
 
         Public Sub New()
@@ -16,9 +16,6 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public Property Caption As String = "Microsoft Excel"
         Public Property Visible As Boolean
-        ' What Copy or Cut put on the clipboard.
-        Friend Clipboard As Range
-        Friend ClipboardCut As Boolean
         Public Property DisplayStatusBar As Boolean = True
         Public Property DisplayFormulaBar As Boolean = True
         Public Property DisplayAlerts As Boolean = True
@@ -26,6 +23,10 @@ Namespace Microsoft.Office.Interop.Excel
         Public Property GenerateTableRefs As Integer = 1
         Public ReadOnly Property AutoCorrect As New AutoCorrect
         Public ReadOnly Property LanguageSettings As New LanguageSettings
+
+        ' What Copy or Cut put on the clipboard.
+        Friend Clipboard As Range
+        Friend ClipboardCut As Boolean
 
         ' 1 after Copy, 2 after Cut, False when nothing waits; setting False empties the clipboard.
         Public Property CutCopyMode As Object
@@ -133,19 +134,12 @@ Namespace Microsoft.Office.Interop.Excel
             _customLists.RemoveAt(ListNum - 1)
         End Sub
 
-        ' ListArray is either an array of strings or a range whose non-empty cells give the items.
-        Public Sub AddCustomList(ListArray As Object, Optional ByRow As Object = Nothing)
+        ' The non-empty cells of the range give the items.
+        Public Sub AddCustomList(ListArray As Range)
             Dim items As New List(Of Object)
-            Dim source As Range = TryCast(ListArray, Range)
-            If source IsNot Nothing Then
-                For Each cell As Range In source.CellList()
-                    If cell.Value IsNot Nothing Then items.Add(CStr(cell.Value))
-                Next
-            Else
-                For Each item As Object In DirectCast(ListArray, IEnumerable)
-                    items.Add(CStr(item))
-                Next
-            End If
+            For Each cell As Range In ListArray.CellList()
+                If cell.Value IsNot Nothing Then items.Add(CStr(cell.Value))
+            Next
             _customLists.Add(items.ToArray())
         End Sub
     End Class
@@ -168,7 +162,7 @@ Namespace Microsoft.Office.Interop.Excel
         ' The lesson file has to exist; its content is not read, so the workbook opens empty.
         Public Function Open(Filename As String, Optional [ReadOnly] As Object = Nothing) As Workbook
             If Not IO.File.Exists(Filename) Then Throw New COMException("'" & Filename & "' could not be found.")
-            Dim wb As New Workbook(_app, IO.Path.GetFileName(Filename.Replace("\"c, IO.Path.DirectorySeparatorChar)))
+            Dim wb As New Workbook(_app)
             Items.Add(wb)
             Active = wb
             Return wb

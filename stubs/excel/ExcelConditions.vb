@@ -21,10 +21,6 @@ Namespace Microsoft.Office.Interop.Excel
             Return R1 <= o.R2 AndAlso o.R1 <= R2 AndAlso C1 <= o.C2 AndAlso o.C1 <= C2
         End Function
 
-        Friend Function Contains(o As CellBlock) As Boolean
-            Return R1 <= o.R1 AndAlso o.R2 <= R2 AndAlso C1 <= o.C1 AndAlso o.C2 <= C2
-        End Function
-
         ' What is left of this block without the cells of o: up to four blocks.
         Friend Function Without(o As CellBlock) As List(Of CellBlock)
             Dim rest As New List(Of CellBlock)
@@ -45,20 +41,6 @@ Namespace Microsoft.Office.Interop.Excel
     Partial Public Class Worksheet
         ' The sheet's conditional formatting rules, highest priority first.
         Friend ReadOnly FormatRules As New List(Of ConditionRule)
-
-        ' Pasting formats within the sheet (PasteSpecial with xlPasteFormats): the pasted cells leave
-        ' their own rules and join the rules of the copied cells.
-        Friend Sub PasteFormatRules(source As Range, target As Range)
-            If source.Sheet IsNot Me Then Return
-            Dim copied As List(Of ConditionRule) = source.FormatConditions.Rules
-            Dim onto As CellBlock = CellBlock.OfRange(target)
-            For Each rule As ConditionRule In FormatRules.Except(copied).ToList()
-                rule.Remove(onto)
-            Next
-            For Each rule As ConditionRule In copied
-                rule.Extend(onto)
-            Next
-        End Sub
     End Class
 
     Partial Public Class Range
@@ -118,7 +100,7 @@ Namespace Microsoft.Office.Interop.Excel
         ' Type 1 compares the cell value (Operator, Formula1), 9 looks for text (String, TextOperator),
         ' 11 tests a date period (DateOperator). Formula1 is kept as formula text: "0" becomes "=0".
         Public Function Add([Type] As Integer, Optional [Operator] As Object = Nothing, Optional Formula1 As Object = Nothing, Optional [String] As Object = Nothing, Optional TextOperator As Object = Nothing, Optional DateOperator As Object = Nothing) As FormatCondition
-            Dim rule As New FormatCondition With {.Type = [Type], .Operator = [Operator], .TextOperator = TextOperator, .DateOperator = DateOperator, .Text = [String]}
+            Dim rule As New FormatCondition With {.Operator = [Operator], .TextOperator = TextOperator, .DateOperator = DateOperator, .Text = [String]}
             If Formula1 IsNot Nothing Then rule.Formula1 = If(CStr(Formula1).StartsWith("="), CStr(Formula1), "=" & CStr(Formula1))
             Return Added(rule)
         End Function
@@ -167,13 +149,6 @@ Namespace Microsoft.Office.Interop.Excel
             If _blocks.Count = 0 Then _sheet.FormatRules.Remove(Me)
         End Sub
 
-        ' Adds cells to the rule, as pasting its formats does.
-        Friend Sub Extend(block As CellBlock)
-            If _blocks.Exists(Function(b) b.Contains(block)) Then Return
-            _blocks.RemoveAll(Function(b) block.Contains(b))
-            _blocks.Add(block)
-        End Sub
-
         Public ReadOnly Property AppliesTo As Range
             Get
                 Dim all As Range = _blocks(0).ToRange(_sheet)
@@ -204,7 +179,6 @@ Namespace Microsoft.Office.Interop.Excel
     Public Class FormatCondition
         Inherits FormattingRule
 
-        Public Property [Type] As Integer
         Public Property [Operator] As Object
         Public Property Formula1 As Object
         Public Property TextOperator As Object
@@ -268,11 +242,9 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
 
         Public ReadOnly Property [Type] As Integer
-        Public ReadOnly Property Value As Object
 
-        Public Sub Modify(NewType As Integer, Optional NewValue As Object = Nothing)
+        Public Sub Modify(NewType As Integer)
             _Type = NewType
-            _Value = NewValue
         End Sub
     End Class
 

@@ -75,9 +75,9 @@ Namespace Microsoft.Office.Interop.Excel
         Public Property Width As Double
         Public Property Height As Double
         Public Property LinkedCell As String = ""
-        Public MustOverride Property Value As Object
+        Public Property Value As Object = 0
 
-        Public Sub [Select](Optional Replace As Object = Nothing)
+        Public Sub [Select]()
             _sheet.Book.SelectedObject = Me
         End Sub
 
@@ -98,8 +98,11 @@ Namespace Microsoft.Office.Interop.Excel
     Public Class CheckBox
         Inherits FormControl
 
+        Public Sub New()
+            Value = -4146
+        End Sub
+
         Public Property Caption As String = ""
-        Public Overrides Property Value As Object = -4146
     End Class
 
     Public Class Spinners
@@ -114,7 +117,6 @@ Namespace Microsoft.Office.Interop.Excel
         Inherits FormControl
 
         Public Property SmallChange As Integer = 1
-        Public Overrides Property Value As Object = 0
     End Class
 
     Public Class DropDowns
@@ -130,7 +132,6 @@ Namespace Microsoft.Office.Interop.Excel
         Inherits FormControl
 
         Public Property ListFillRange As String = ""
-        Public Overrides Property Value As Object = 0
     End Class
 
 End Namespace

@@ -23,9 +23,8 @@ Namespace Microsoft.Office.Interop.Excel
         Friend ReadOnly PivotTableList As New List(Of PivotTable)
         Friend ReadOnly ShapeList As New List(Of Shape)
 
-        Public Function PivotTables(Index As Object) As PivotTable
-            If TypeOf Index Is String Then Return PivotTableList.First(Function(p) String.Equals(p.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
-            Return PivotTableList(CInt(Index) - 1)
+        Public Function PivotTables(Index As Integer) As PivotTable
+            Return PivotTableList(Index - 1)
         End Function
 
         Public ReadOnly Property Shapes As Shapes
@@ -88,7 +87,7 @@ Namespace Microsoft.Office.Interop.Excel
             Me.SourceData = sourceData
         End Sub
 
-        Public ReadOnly Property SourceData As String
+        Friend ReadOnly SourceData As String
 
         ' TableDestination is a range or a reference such as "Statistika!R3C1".
         Public Function CreatePivotTable(TableDestination As Object, Optional TableName As Object = Nothing, Optional DefaultVersion As Object = Nothing) As PivotTable
@@ -114,17 +113,16 @@ Namespace Microsoft.Office.Interop.Excel
             Me.SourceData = sourceData
         End Sub
 
-        Public Property Name As String
+        Public ReadOnly Property Name As String
         Public ReadOnly Property SourceData As String
         Public Property InnerDetail As String = ""
         Public ReadOnly Property PivotColumnAxis As New PivotAxis
 
         ' A field of the source, by its header text; the source is not read, so any name is a field.
-        Public Function PivotFields(Index As Object) As PivotField
-            If Not TypeOf Index Is String Then Return _fields(CInt(Index) - 1)
-            Dim field As PivotField = _fields.Find(Function(f) String.Equals(f.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
+        Public Function PivotFields(Index As String) As PivotField
+            Dim field As PivotField = _fields.Find(Function(f) String.Equals(f.SourceName, Index, StringComparison.OrdinalIgnoreCase))
             If field Is Nothing Then
-                field = New PivotField(Me, CStr(Index))
+                field = New PivotField(Me, Index)
                 _fields.Add(field)
             End If
             Return field
@@ -167,16 +165,15 @@ Namespace Microsoft.Office.Interop.Excel
                 Return _tableStyle2
             End Get
             Set(value As Object)
-                _tableStyle2 = If(TryCast(value, TableStyle), New TableStyle(CStr(value)))
+                _tableStyle2 = New TableStyle(CStr(value))
             End Set
         End Property
 
         Public Sub Update()
         End Sub
 
-        Public Function RefreshTable() As Boolean
-            Return True
-        End Function
+        Public Sub RefreshTable()
+        End Sub
     End Class
 
     Public Class PivotFieldList
@@ -206,21 +203,12 @@ Namespace Microsoft.Office.Interop.Excel
         Friend Sub New(table As PivotTable, sourceName As String)
             _table = table
             Me.SourceName = sourceName
-            Name = sourceName
+            Caption = sourceName
         End Sub
 
         Public ReadOnly Property SourceName As String
-        Public Property Name As String
-        Public Property [Function] As Integer = -4157
-
         Public Property Caption As String
-            Get
-                Return Name
-            End Get
-            Set(value As String)
-                Name = value
-            End Set
-        End Property
+        Public Property [Function] As Integer = -4157
 
         Private ReadOnly Property Area As List(Of PivotField)
             Get
@@ -257,7 +245,7 @@ Namespace Microsoft.Office.Interop.Excel
                 Return _currentPage
             End Get
             Set(value As Object)
-                _currentPage = If(TryCast(value, PivotItem), New PivotItem(CStr(value)))
+                _currentPage = New PivotItem(CStr(value))
             End Set
         End Property
 
@@ -274,7 +262,8 @@ Namespace Microsoft.Office.Interop.Excel
         Public ReadOnly Property Name As String
     End Class
 
-    ' The lines of an axis are what Excel draws from the data; a line is known only by its position.
+    ' The lines of an axis are what Excel draws from the data: any position gives a line, for AutoSort,
+    ' which sorts nothing here.
     Public Class PivotAxis
         Public ReadOnly Property PivotLines As New PivotLines
     End Class
@@ -282,17 +271,12 @@ Namespace Microsoft.Office.Interop.Excel
     Public Class PivotLines
         Default Public ReadOnly Property Item(Index As Integer) As PivotLine
             Get
-                Return New PivotLine(Index)
+                Return New PivotLine
             End Get
         End Property
     End Class
 
     Public Class PivotLine
-        Friend ReadOnly Position As Integer
-
-        Friend Sub New(position As Integer)
-            Me.Position = position
-        End Sub
     End Class
 
     Public Class Shapes
@@ -333,7 +317,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public ReadOnly Property Chart As Chart
 
-        Public Sub [Select](Optional Replace As Object = Nothing)
+        Public Sub [Select]()
             _sheet.Book.SelectedObject = Me
         End Sub
     End Class

@@ -280,7 +280,7 @@ Namespace Microsoft.Office.Interop.Excel
             Return first
         End Function
 
-        Private Shared ReadOnly CellReference As New Regex("(?<![A-Za-z0-9_.!\]])(\$?)([A-Za-z]{1,3})(\$?)(\d{1,7})(?![A-Za-z0-9_(])")
+        Private Shared ReadOnly CellReference As New Regex("(?<![A-Za-z0-9_.\]])(\$?)([A-Za-z]{1,3})(\$?)(\d{1,7})(?![A-Za-z0-9_(!])")
         Private Shared ReadOnly R1C1Reference As New Regex("(?<![A-Za-z0-9_.])R(\[-?\d+\]|\d+)?C(\[-?\d+\]|\d+)?(?![A-Za-z0-9_(])", RegexOptions.IgnoreCase)
 
         ' Applies a rewrite to the parts of a formula outside its quoted strings.

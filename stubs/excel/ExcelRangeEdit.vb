@@ -33,18 +33,44 @@ Namespace Microsoft.Office.Interop.Excel
             Next
             dest.Layers.Add(New FormatLayer With {.Prop = "*", .Row1 = block.Row1, .Col1 = block.Col1, .Row2 = block.Row2, .Col2 = block.Col2})
             dest.Layers.AddRange(layers)
+            ' Border lines, merged areas, comments and character formats go along.
             Dim edges As New List(Of KeyValuePair(Of String, BorderLine))
             For Each e As KeyValuePair(Of String, BorderLine) In _sheet.Edges
+                If Not OnEdgeOf(e.Key) Then Continue For
                 Dim p As String() = e.Key.Split("|"c)
-                Dim r As Integer = CInt(p(1)), c As Integer = CInt(p(2))
-                If r >= Row1 AndAlso r <= Row2 + 1 AndAlso c >= Col1 AndAlso c <= Col2 + 1 Then
-                    edges.Add(New KeyValuePair(Of String, BorderLine)(p(0) & "|" & (r + dr) & "|" & (c + dc), e.Value))
-                End If
+                edges.Add(New KeyValuePair(Of String, BorderLine)(p(0) & "|" & (CInt(p(1)) + dr) & "|" & (CInt(p(2)) + dc), e.Value.Clone()))
+            Next
+            For Each k As String In dest.Edges.Keys.ToList()
+                If block.OnEdgeOf(k) Then dest.Edges.Remove(k)
             Next
             For Each e As KeyValuePair(Of String, BorderLine) In edges
                 dest.Edges(e.Key) = e.Value
             Next
+            Dim merged As List(Of Range) = _sheet.MergeAreas.FindAll(Function(m) m.Row1 >= Row1 AndAlso m.Row2 <= Row2 AndAlso m.Col1 >= Col1 AndAlso m.Col2 <= Col2)
+            dest.MergeAreas.RemoveAll(Function(m) m.Intersects(block))
+            For Each m As Range In merged
+                dest.MergeAreas.Add(New Range(dest, m.Row1 + dr, m.Col1 + dc, m.Row2 + dr, m.Col2 + dc))
+            Next
+            For Each k As Long In _sheet.Comments.Keys.ToList()
+                Dim r As Integer = CInt(k \ (Worksheet.MaxCol + 1)), c As Integer = CInt(k Mod (Worksheet.MaxCol + 1))
+                If Contains(r, c) Then dest.Comments(Worksheet.Key(r + dr, c + dc)) = _sheet.Comments(k).Clone()
+            Next
+            For Each k As Long In _sheet.CharacterRuns.Keys.ToList()
+                Dim r As Integer = CInt(k \ (Worksheet.MaxCol + 1)), c As Integer = CInt(k Mod (Worksheet.MaxCol + 1))
+                If Contains(r, c) Then dest.CharacterRuns(Worksheet.Key(r + dr, c + dc)) = New List(Of FormatLayer)(_sheet.CharacterRuns(k))
+            Next
         End Sub
+
+        ' Whether an edge key ("H|r|c", "V|r|c", "D5|r|c") is an edge of one of this block's cells.
+        Friend Function OnEdgeOf(key As String) As Boolean
+            Dim p As String() = key.Split("|"c)
+            Dim r As Integer = CInt(p(1)), c As Integer = CInt(p(2))
+            Select Case p(0)
+                Case "H" : Return r >= Row1 AndAlso r <= Row2 + 1 AndAlso c >= Col1 AndAlso c <= Col2
+                Case "V" : Return r >= Row1 AndAlso r <= Row2 AndAlso c >= Col1 AndAlso c <= Col2 + 1
+                Case Else : Return Contains(r, c)
+            End Select
+        End Function
 
 
         ' ---- clipboard ----
@@ -64,11 +90,16 @@ Namespace Microsoft.Office.Interop.Excel
             MoveTo(DirectCast(Destination, Range))
         End Sub
 
+        ' The cells left behind are emptied, with their formats and comments.
         Friend Sub MoveTo(target As Range)
             CopyTo(target, False)
             Dim block As New Range(target.Sheet, target.Row1, target.Col1, target.Row1 + Row2 - Row1, target.Col1 + Col2 - Col1)
+            If Not block.Intersects(Me) Then
+                Clear()
+                Return
+            End If
             For Each cell As Range In CellList()
-                If Not block.Contains(cell.Row1, cell.Col1) OrElse block.Sheet IsNot _sheet Then cell.SetContent(cell.Row1, cell.Col1, Nothing)
+                If Not block.Contains(cell.Row1, cell.Col1) Then cell.SetContent(cell.Row1, cell.Col1, Nothing)
             Next
         End Sub
 
@@ -121,11 +152,7 @@ Namespace Microsoft.Office.Interop.Excel
                 _sheet.Layers.RemoveAll(Function(l) l.Prop <> "ColumnWidth" AndAlso l.Prop <> "Hidden" AndAlso l.Row1 >= a.Row1 AndAlso l.Row2 <= a.Row2 AndAlso l.Col1 >= a.Col1 AndAlso l.Col2 <= a.Col2)
                 _sheet.Layers.Add(New FormatLayer With {.Prop = "*", .Row1 = a.Row1, .Col1 = a.Col1, .Row2 = a.Row2, .Col2 = a.Col2})
                 For Each k As String In _sheet.Edges.Keys.ToList()
-                    Dim p As String() = k.Split("|"c)
-                    Dim r As Integer = CInt(p(1)), c As Integer = CInt(p(2))
-                    Dim onCell As Boolean = If(p(0) = "H", r >= a.Row1 AndAlso r <= a.Row2 + 1 AndAlso c >= a.Col1 AndAlso c <= a.Col2,
-                        If(p(0) = "V", r >= a.Row1 AndAlso r <= a.Row2 AndAlso c >= a.Col1 AndAlso c <= a.Col2 + 1, a.Contains(r, c)))
-                    If onCell Then _sheet.Edges.Remove(k)
+                    If a.OnEdgeOf(k) Then _sheet.Edges.Remove(k)
                 Next
                 For Each k As Long In _sheet.CharacterRuns.Keys.ToList()
                     If a.Contains(CInt(k \ (Worksheet.MaxCol + 1)), CInt(k Mod (Worksheet.MaxCol + 1))) Then _sheet.CharacterRuns.Remove(k)
@@ -261,6 +288,14 @@ Namespace Microsoft.Office.Interop.Excel
                 Return New CommentShape(Me)
             End Get
         End Property
+
+        Friend Function Clone() As Comment
+            Dim copy As New Comment With {._text = _text}
+            For Each f As KeyValuePair(Of String, Object) In FontFormat
+                copy.FontFormat(f.Key) = f.Value
+            Next
+            Return copy
+        End Function
 
         ' Text(text) sets the text, Text() reads it.
         Public Function Text(Optional NewText As Object = Nothing) As String

@@ -40,10 +40,9 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(Index As Object) As ListObject
+        Default Public ReadOnly Property Item(Index As Integer) As ListObject
             Get
-                If TypeOf Index Is String Then Return Items.First(Function(t) String.Equals(t.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
-                Return Items(CInt(Index) - 1)
+                Return Items(Index - 1)
             End Get
         End Property
 
@@ -127,7 +126,7 @@ Namespace Microsoft.Office.Interop.Excel
                 Return _tableStyle
             End Get
             Set(value As Object)
-                _tableStyle = If(TryCast(value, TableStyle), New TableStyle(CStr(value)))
+                _tableStyle = New TableStyle(CStr(value))
             End Set
         End Property
 
@@ -200,7 +199,7 @@ Namespace Microsoft.Office.Interop.Excel
             _table = table
         End Sub
 
-        Public ReadOnly Property Index As Integer
+        Private ReadOnly Property Index As Integer
             Get
                 Return _table.Columns.IndexOf(Me) + 1
             End Get
@@ -327,7 +326,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
 
         Public Function Add(Key As Range, Optional SortOn As Object = 0, Optional Order As Object = 1, Optional DataOption As Object = 0) As SortField
-            Dim made As New SortField With {.Key = Key, .SortOn = CInt(SortOn), .Order = CInt(Order), .DataOption = CInt(DataOption)}
+            Dim made As New SortField With {.Key = Key, .SortOn = CInt(SortOn), .Order = CInt(Order)}
             _items.Add(made)
             Return made
         End Function
@@ -337,7 +336,6 @@ Namespace Microsoft.Office.Interop.Excel
         Public Property Key As Range
         Public Property SortOn As Integer
         Public Property Order As Integer
-        Public Property DataOption As Integer
     End Class
 
 End Namespace

@@ -14,13 +14,10 @@ Namespace Microsoft.Office.Interop.Excel
         ' A selected object other than a range (a chart or a control), or Nothing.
         Friend SelectedObject As Object
 
-        Friend Sub New(app As Application, name As String)
+        Friend Sub New(app As Application)
             _app = app
             _window = New Window(Me)
-            Me.Name = name
         End Sub
-
-        Public ReadOnly Property Name As String
 
         Friend ReadOnly Property App As Application
             Get

@@ -163,9 +163,6 @@ Namespace Microsoft.Office.Interop.Excel
             End While
             Dim made As New Worksheet(_book, Name & " (" & n & ")")
             Cells.CopyTo(made.Cells, True)
-            For Each width As FormatLayer In Layers.Where(Function(l) l.Prop = "ColumnWidth" OrElse l.Prop = "Hidden")
-                made.Layers.Add(width)
-            Next
             _book.SheetList.Insert(_book.SheetList.IndexOf(After) + 1, made)
             _book.Activate(made, True)
         End Sub
@@ -218,7 +215,10 @@ Namespace Microsoft.Office.Interop.Excel
         Friend Weight As Object = 2
         Friend ColorIndex As Object = -4105
         Friend TintAndShade As Object = 0
-        Friend Color As Object = 0
+
+        Friend Function Clone() As BorderLine
+            Return DirectCast(MemberwiseClone(), BorderLine)
+        End Function
     End Class
 
 End Namespace
