@@ -24,18 +24,17 @@ Namespace Microsoft.Office.Interop.Excel
         Public ReadOnly Property AutoCorrect As New AutoCorrect
         Public ReadOnly Property LanguageSettings As New LanguageSettings
 
-        ' What Copy or Cut put on the clipboard.
+        ' What Copy put on the clipboard.
         Friend Clipboard As Range
-        Friend ClipboardCut As Boolean
 
-        ' 1 after Copy, 2 after Cut, False when nothing waits; setting False empties the clipboard.
+        ' 1 (xlCopy) after Copy, False when nothing waits; setting False empties the clipboard.
         Public Property CutCopyMode As Object
             Get
                 If Clipboard Is Nothing Then Return False
-                Return If(ClipboardCut, 2, 1)
+                Return 1
             End Get
             Set(value As Object)
-                If Not CBool(value) Then Clipboard = Nothing : ClipboardCut = False
+                If Not CBool(value) Then Clipboard = Nothing
             End Set
         End Property
 

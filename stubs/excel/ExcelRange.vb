@@ -133,8 +133,8 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
 
         Private Function BlockAddress() As String
-            If Row1 = 1 AndAlso Row2 = Worksheet.MaxRow Then Return "$" & Worksheet.ColumnLetters(Col1) & ":$" & Worksheet.ColumnLetters(Col2)
             If Col1 = 1 AndAlso Col2 = Worksheet.MaxCol Then Return "$" & Row1 & ":$" & Row2
+            If Row1 = 1 AndAlso Row2 = Worksheet.MaxRow Then Return "$" & Worksheet.ColumnLetters(Col1) & ":$" & Worksheet.ColumnLetters(Col2)
             Dim first As String = "$" & Worksheet.ColumnLetters(Col1) & "$" & Row1
             If Row1 = Row2 AndAlso Col1 = Col2 Then Return first
             Return first & ":$" & Worksheet.ColumnLetters(Col2) & "$" & Row2

@@ -72,28 +72,17 @@ Namespace Microsoft.Office.Interop.Excel
             End Select
         End Function
 
-
         ' ---- clipboard ----
 
         Public Sub Copy()
             _sheet.Book.App.Clipboard = Me
-            _sheet.Book.App.ClipboardCut = False
         End Sub
 
-        ' With a destination the cells move there at once; without one they wait for Paste.
-        Public Sub Cut(Optional Destination As Object = Nothing)
-            If Destination Is Nothing Then
-                _sheet.Book.App.Clipboard = Me
-                _sheet.Book.App.ClipboardCut = True
-                Return
-            End If
-            MoveTo(DirectCast(Destination, Range))
-        End Sub
-
-        ' The cells left behind are emptied, with their formats and comments.
-        Friend Sub MoveTo(target As Range)
-            CopyTo(target, False)
-            Dim block As New Range(target.Sheet, target.Row1, target.Col1, target.Row1 + Row2 - Row1, target.Col1 + Col2 - Col1)
+        ' The cells move to the destination; the cells left behind are emptied, with their formats
+        ' and comments.
+        Public Sub Cut(Destination As Range)
+            CopyTo(Destination, False)
+            Dim block As New Range(Destination.Sheet, Destination.Row1, Destination.Col1, Destination.Row1 + Row2 - Row1, Destination.Col1 + Col2 - Col1)
             If Not block.Intersects(Me) Then
                 Clear()
                 Return

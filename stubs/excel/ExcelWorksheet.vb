@@ -167,17 +167,12 @@ Namespace Microsoft.Office.Interop.Excel
             _book.Activate(made, True)
         End Sub
 
-        ' Pastes what was copied or cut at the selection, contents and formats as they are.
+        ' Pastes what was copied at the selection, contents and formats as they are; a copy of whole
+        ' columns brings their widths.
         Public Sub Paste()
-            Dim app As Application = _book.App
-            If app.Clipboard Is Nothing Then Throw New COMException("Paste method of Worksheet class failed", &H800A03EC)
-            Dim target As Range = SelectionValue
-            If app.ClipboardCut Then
-                app.Clipboard.MoveTo(target)
-                app.CutCopyMode = False
-            Else
-                app.Clipboard.CopyTo(target, app.Clipboard.Row1 = 1 AndAlso app.Clipboard.Row2 = MaxRow)
-            End If
+            Dim source As Range = _book.App.Clipboard
+            If source Is Nothing Then Throw New COMException("Paste method of Worksheet class failed", &H800A03EC)
+            source.CopyTo(SelectionValue, source.Row1 = 1 AndAlso source.Row2 = MaxRow)
         End Sub
 
         Public ReadOnly Property ProtectContents As Boolean
