@@ -1,7 +1,3 @@
-Imports System.IO
-Imports Xunit
-Imports kod_excel
-
 ' The lesson checks that rest on conditional formats (lesson 7), tables (14), pivot tables and charts
 ' (16) and form controls (17): what makes them pass, and what must make them fail.
 Public Class ExcelFeatureTests
@@ -17,20 +13,20 @@ Public Class ExcelFeatureTests
     Private Sub Proved(lekce As Integer, ParamArray ukoly As Integer())
         For Each u In ukoly
             Select Case lekce
-                Case 7 : ProvedLekci7.Proved7(u, kniha)
-                Case 14 : ProvedLekci14.Proved14(u, kniha)
-                Case 16 : ProvedLekci16.Proved16(u, kniha)
-                Case 17 : ProvedLekci17.Proved17(u, kniha)
+                Case 7 : kod_excel.ProvedLekci7.Proved7(u, kniha)
+                Case 14 : kod_excel.ProvedLekci14.Proved14(u, kniha)
+                Case 16 : kod_excel.ProvedLekci16.Proved16(u, kniha)
+                Case 17 : kod_excel.ProvedLekci17.Proved17(u, kniha)
             End Select
         Next
     End Sub
 
     Private Function Kontrola(lekce As Integer, ukol As Integer) As String
         Select Case lekce
-            Case 7 : Return KontrolaLekce7.Kontrola7(ukol, kniha)
-            Case 14 : Return KontrolaLekce14.Kontrola14(ukol, kniha)
-            Case 16 : Return KontrolaLekce16.Kontrola16(ukol, kniha)
-            Case Else : Return KontrolaLekce17.Kontrola17(ukol, kniha)
+            Case 7 : Return kod_excel.KontrolaLekce7.Kontrola7(ukol, kniha)
+            Case 14 : Return kod_excel.KontrolaLekce14.Kontrola14(ukol, kniha)
+            Case 16 : Return kod_excel.KontrolaLekce16.Kontrola16(ukol, kniha)
+            Case Else : Return kod_excel.KontrolaLekce17.Kontrola17(ukol, kniha)
         End Select
     End Function
 

@@ -1,6 +1,3 @@
-Imports Xunit
-Imports kod_excel
-
 ' Rules of the Excel checks' text and formula comparisons (_Funkce), which need no workbook.
 Public Class ExcelFunkceTests
 

@@ -1,10 +1,3 @@
-Imports System.IO
-Imports System.Reflection
-Imports System.Threading
-Imports System.Windows.Forms
-Imports Xunit
-Imports kod_excel
-
 ' The Excel jobs through DefiniceExcel as the lesson form calls them, and the rules of the checks'
 ' helpers (_Funkce) on ranges of an opened workbook. They run apart from other tests, whose message
 ' boxes the closing timer would otherwise meet.

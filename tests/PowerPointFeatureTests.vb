@@ -1,7 +1,3 @@
-Imports System.IO
-Imports Xunit
-Imports kod_powerpoint
-
 ' The lesson checks that rest on animations, slide transitions, action settings and tables, and the
 ' Funkce helpers behind them, on a presentation that holds what the lesson file would hold.
 Public Class PowerPointFeatureTests
@@ -27,12 +23,12 @@ Public Class PowerPointFeatureTests
     Private Sub OverUkol(lekce As Integer, ukol As Integer, Optional od As Integer = 1)
         Dim proved = Sub(u As Integer)
                          Select Case lekce
-                             Case 9 : ProvedLekci9.Proved9(u, pres)
-                             Case 10 : ProvedLekci10.Proved10(u, pres)
-                             Case 11 : ProvedLekci11.Proved11(u, pres)
+                             Case 9 : kod_powerpoint.ProvedLekci9.Proved9(u, pres)
+                             Case 10 : kod_powerpoint.ProvedLekci10.Proved10(u, pres)
+                             Case 11 : kod_powerpoint.ProvedLekci11.Proved11(u, pres)
                          End Select
                      End Sub
-        Dim kontrola = Function() If(lekce = 9, KontrolaLekce9.Kontrola9(ukol, pres), If(lekce = 10, KontrolaLekce10.Kontrola10(ukol, pres), KontrolaLekce11.Kontrola11(ukol, pres)))
+        Dim kontrola = Function() If(lekce = 9, kod_powerpoint.KontrolaLekce9.Kontrola9(ukol, pres), If(lekce = 10, kod_powerpoint.KontrolaLekce10.Kontrola10(ukol, pres), kod_powerpoint.KontrolaLekce11.Kontrola11(ukol, pres)))
         For u = od To ukol - 1
             proved(u)
         Next
@@ -91,10 +87,10 @@ Public Class PowerPointFeatureTests
         Nadpisy()
         Dim voda = pres.Slides(3).Shapes.AddShape(9, 50, 100, 150, 80)
         voda.TextFrame.TextRange.Text = "Okysličená voda"
-        ProvedLekci11.Proved11(1, pres)
-        Assert.Equal("Ano", KontrolaLekce11.Kontrola11(1, pres))
+        kod_powerpoint.ProvedLekci11.Proved11(1, pres)
+        Assert.Equal("Ano", kod_powerpoint.KontrolaLekce11.Kontrola11(1, pres))
         pres.Slides(3).TimeLine.MainSequence.AddEffect(voda, 10)
-        Assert.Equal("", KontrolaLekce11.Kontrola11(1, pres))
+        Assert.Equal("", kod_powerpoint.KontrolaLekce11.Kontrola11(1, pres))
     End Sub
 
     ' Lesson 11: transitions of single slides must leave the presentation's transitions mixed.
@@ -112,10 +108,10 @@ Public Class PowerPointFeatureTests
     <Fact>
     Public Sub Lekce_11_stejny_prechod_vsech_snimku_neni_ukol_9()
         Nadpisy()
-        ProvedLekci11.Proved11(9, pres)
-        Assert.Equal("Ano", KontrolaLekce11.Kontrola11(9, pres))
+        kod_powerpoint.ProvedLekci11.Proved11(9, pres)
+        Assert.Equal("Ano", kod_powerpoint.KontrolaLekce11.Kontrola11(9, pres))
         pres.Slides.Range.SlideShowTransition.EntryEffect = 1281
-        Assert.Equal("", KontrolaLekce11.Kontrola11(9, pres))
+        Assert.Equal("", kod_powerpoint.KontrolaLekce11.Kontrola11(9, pres))
     End Sub
 
     ' Lesson 10: hyperlinks on lines, words, a picture and the master's buttons.
@@ -172,7 +168,7 @@ Public Class PowerPointFeatureTests
         For c = 1 To 5
             tabulka.Cell(1, c).Shape.TextFrame.TextRange.Text = nazvy(c - 1)
         Next
-        ProvedLekci9.Proved9(1, pres)
+        kod_powerpoint.ProvedLekci9.Proved9(1, pres)
         pres.Slides(4).Shapes.AddTextbox(1, 50, 20, 600, 60)
         pres.Slides(4).Shapes.AddTextbox(1, 50, 120, 600, 300)
         OverUkol(9, ukol, 2)

@@ -1,6 +1,3 @@
-Imports Xunit
-Imports kod_powerpoint
-
 ' Rules of the PowerPoint checks' helpers (Funkce) that need no presentation.
 Public Class PowerPointFunkceTests
 

@@ -1,9 +1,3 @@
-Imports System.IO
-Imports System.Threading
-Imports System.Windows.Forms
-Imports Xunit
-Imports kod_powerpoint
-
 ' The PowerPoint jobs through DefinicePowerPoint as the lesson form calls them, and the rules of the
 ' Funkce helpers on the shapes and slides of an opened presentation.
 Public Class PowerPointTests

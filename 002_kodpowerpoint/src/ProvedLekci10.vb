@@ -51,9 +51,9 @@ Module ProvedLekci10
                 Case 6
                     'Vytvoření paletty barev pro titulní snímek a zvolení při spuštění 7. barvy
                     If mojepres.HasTitleMaster Then
-                        mojepres.TitleMaster.ColorScheme.Colors(7).RGB = RGB(64, 176, 240)
+                        mojepres.TitleMaster.ColorScheme.Colors(7).RGB = RGB(0, 176, 240)
                     End If
-                    mojepres.Designs(1).SlideMaster.ColorScheme.Colors(7).RGB = RGB(64, 176, 240)
+                    mojepres.Designs(1).SlideMaster.ColorScheme.Colors(7).RGB = RGB(0, 176, 240)
                     Dim barva As Object
                     barva = mojepres.Designs(1).SlideMaster.ColorScheme
                     ' Adds a copy of the changed slide master scheme to the presentation's

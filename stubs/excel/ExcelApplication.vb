@@ -1,6 +1,5 @@
 ' Stand-in for Microsoft Excel: the Application object that CreateObject("Excel.Application") starts,
 ' with its workbooks, windows, language settings, AutoCorrect options and custom lists.
-Imports System.Runtime.InteropServices
 
 Namespace Microsoft.Office.Interop.Excel
 

@@ -1,7 +1,6 @@
 ' Stand-in for Microsoft Excel: conditional formatting. A sheet keeps its rules in priority order, each
 ' over the cells it applies to; Range.FormatConditions lists the rules that touch the range. The rules
 ' are kept as written; nothing is evaluated against the cell values.
-Imports System.Runtime.InteropServices
 
 Namespace Microsoft.Office.Interop.Excel
 

@@ -1,6 +1,5 @@
 ' Stand-in for Microsoft Excel: the formatting objects of a range (Font, Interior, Borders, Border,
 ' Characters). Each reads and writes the formats its range keeps on the sheet.
-Imports System.Runtime.InteropServices
 
 Namespace Microsoft.Office.Interop.Excel
 

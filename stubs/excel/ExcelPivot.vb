@@ -1,7 +1,6 @@
 ' Stand-in for Microsoft Excel: pivot tables and charts. A pivot table keeps its layout (which field is in
 ' the rows, columns, filter and values, in which order, with which settings); it is not rendered into
 ' cells and computes nothing. A chart keeps its type and the pivot table it was made from, and is not drawn.
-Imports System.Runtime.InteropServices
 
 Namespace Microsoft.Office.Interop.Excel
 

@@ -1,9 +1,6 @@
 ' Stand-in for Microsoft Excel: a range of cells on a sheet. It keeps what the code writes and gives it
 ' back, cell by cell, through any range over those cells; a read over several cells gives their common
 ' value, or Null (DBNull.Value) when they differ. Nothing is computed: formulas stay text.
-Imports System.Globalization
-Imports System.Runtime.InteropServices
-Imports System.Text.RegularExpressions
 
 Namespace Microsoft.Office.Interop.Excel
 

@@ -1,8 +1,6 @@
 ' Stand-in for Microsoft Excel: what the code does to a range besides reading and writing it: copy and
 ' paste, merge, clear, comments, find and replace, names. The steps that Excel works out for itself
 ' (AutoFill, AutoFit, PasteSpecial, shifting cells on Insert and Delete) are accepted and change nothing.
-Imports System.Runtime.InteropServices
-Imports System.Text.RegularExpressions
 
 Namespace Microsoft.Office.Interop.Excel
 

@@ -1,6 +1,5 @@
 ' Stand-in for Microsoft Excel: tables (list objects) with their columns, sort settings and AutoFilter.
 ' A table is a block of cells with its own settings; sorting and filtering move no data.
-Imports System.Runtime.InteropServices
 
 Namespace Microsoft.Office.Interop.Excel
 

@@ -1,6 +1,5 @@
 ' Stand-in for Microsoft Excel: a workbook with its window, sheets, defined names and page setup.
 ' A sheet that the code names comes into being when it is first reached.
-Imports System.Runtime.InteropServices
 
 Namespace Microsoft.Office.Interop.Excel
 

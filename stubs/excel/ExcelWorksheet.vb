@@ -1,7 +1,5 @@
 ' Stand-in for Microsoft Excel: a worksheet and what it stores: cell contents, formats, border lines,
 ' merged areas, comments, the selection, protection and page setup.
-Imports System.Runtime.InteropServices
-Imports System.Text.RegularExpressions
 
 Namespace Microsoft.Office.Interop.Excel
 
