@@ -1,7 +1,5 @@
 ' The Excel jobs through DefiniceExcel as the lesson form calls them, and the rules of the checks'
-' helpers (_Funkce) on ranges of an opened workbook. They run apart from other tests, whose message
-' boxes the closing timer would otherwise meet.
-<Collection("Excel")>
+' helpers (_Funkce) on ranges of an opened workbook.
 Public Class ExcelTests
     Implements IDisposable
 
@@ -193,8 +191,4 @@ Public Class ExcelTests
         Assert.True(_Funkce.bez_formatovani(Sesit(), "Prodej", "A4:J25"))
     End Sub
 
-End Class
-
-<CollectionDefinition("Excel", DisableParallelization:=True)>
-Public Class ExcelKolekce
 End Class
