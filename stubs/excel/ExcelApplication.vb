@@ -77,7 +77,7 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Public ReadOnly Property ActiveSheet As Worksheet
+        Friend ReadOnly Property ActiveSheet As Worksheet
             Get
                 If ActiveWorkbook Is Nothing Then Return Nothing
                 Return ActiveWorkbook.ActiveSheet
@@ -172,10 +172,11 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
     End Class
 
-    Partial Public Class Windows
-        Friend ReadOnly Items As List(Of Window)
+    ' A collection as Office gives it: how many items it has, and each by its 1-based position.
+    Public MustInherit Class ItemList(Of T)
+        Friend ReadOnly Items As List(Of T)
 
-        Friend Sub New(items As List(Of Window))
+        Friend Sub New(items As List(Of T))
             Me.Items = items
         End Sub
 
@@ -185,11 +186,19 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(Index As Integer) As Window
+        Default Public ReadOnly Property Item(Index As Integer) As T
             Get
                 Return Items(Index - 1)
             End Get
         End Property
+    End Class
+
+    Partial Public Class Windows
+        Inherits ItemList(Of Window)
+
+        Friend Sub New(items As List(Of Window))
+            MyBase.New(items)
+        End Sub
     End Class
 
     ' A workbook's window: it shows the workbook's active sheet, its selection and its sheet group.

@@ -274,23 +274,11 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Public Class ColorScaleCriteria
-        Private ReadOnly _items As List(Of ColorScaleCriterion)
+        Inherits ItemList(Of ColorScaleCriterion)
 
         Friend Sub New(items As List(Of ColorScaleCriterion))
-            _items = items
+            MyBase.New(items)
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _items.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(Index As Integer) As ColorScaleCriterion
-            Get
-                Return _items(Index - 1)
-            End Get
-        End Property
     End Class
 
     Public Class ColorScaleCriterion

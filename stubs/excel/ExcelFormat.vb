@@ -204,7 +204,7 @@ Namespace Microsoft.Office.Interop.Excel
             Dim cellValue As Object = _range.ReadFormat("Font." & prop)
             Dim runs As List(Of FormatLayer) = Nothing
             _range.Sheet.CharacterRuns.TryGetValue(Worksheet.Key(_range.Row1, _range.Col1), runs)
-            Dim first As Object = Nothing, seen As Boolean = False
+            Dim values As New List(Of Object)
             For i As Integer = _start To _start + Math.Max(Span, 1) - 1
                 Dim v As Object = cellValue
                 If runs IsNot Nothing Then
@@ -212,13 +212,9 @@ Namespace Microsoft.Office.Interop.Excel
                         If runs(j).Prop = prop AndAlso runs(j).Covers(1, i) Then v = runs(j).Value : Exit For
                     Next
                 End If
-                If Not seen Then
-                    first = v : seen = True
-                ElseIf Not Range.SameValue(first, v) Then
-                    Return DBNull.Value
-                End If
+                values.Add(v)
             Next
-            Return first
+            Return Range.CommonValue(values)
         End Function
 
         Friend Sub WriteFont(prop As String, value As Object)
@@ -277,19 +273,14 @@ Namespace Microsoft.Office.Interop.Excel
         End Function
 
         Private Function Read(part As Func(Of BorderLine, Object)) As Object
-            Dim first As Object = Nothing, seen As Boolean = False
+            Dim values As New List(Of Object)
             For Each k As String In EdgeKeys()
                 Dim line As BorderLine = Nothing
                 If Not _range.Sheet.Edges.TryGetValue(k, line) Then line = New BorderLine
-                Dim v As Object = part(line)
-                If Not seen Then
-                    first = v : seen = True
-                ElseIf Not Range.SameValue(first, v) Then
-                    Return DBNull.Value
-                End If
+                values.Add(part(line))
             Next
-            If Not seen Then Return part(New BorderLine)
-            Return first
+            If values.Count = 0 Then Return part(New BorderLine)
+            Return Range.CommonValue(values)
         End Function
 
         Private Sub Write(change As Action(Of BorderLine))

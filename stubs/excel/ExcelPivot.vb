@@ -176,23 +176,11 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Public Class PivotFieldList
-        Private ReadOnly _items As List(Of PivotField)
+        Inherits ItemList(Of PivotField)
 
         Friend Sub New(items As List(Of PivotField))
-            _items = items
+            MyBase.New(items)
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _items.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(Index As Integer) As PivotField
-            Get
-                Return _items(Index - 1)
-            End Get
-        End Property
     End Class
 
     Public Class PivotField

@@ -35,10 +35,6 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Friend Function SameCells(other As Range) As Boolean
-            Return other IsNot Nothing AndAlso other.Sheet Is _sheet AndAlso other.Row1 = Row1 AndAlso other.Col1 = Col1 AndAlso other.Row2 = Row2 AndAlso other.Col2 = Col2
-        End Function
-
         Friend Function Intersects(other As Range) As Boolean
             Return other IsNot Nothing AndAlso other.Sheet Is _sheet AndAlso Row1 <= other.Row2 AndAlso other.Row1 <= Row2 AndAlso Col1 <= other.Col2 AndAlso other.Col1 <= Col2
         End Function
@@ -80,19 +76,13 @@ Namespace Microsoft.Office.Interop.Excel
             Return list
         End Function
 
-        Private ReadOnly Property CellCount As Long
+        Public ReadOnly Property Count As Long
             Get
                 Dim n As Long = 0
                 For Each a As Range In Areas
                     n += CLng(a.Row2 - a.Row1 + 1) * (a.Col2 - a.Col1 + 1)
                 Next
                 Return n
-            End Get
-        End Property
-
-        Public ReadOnly Property Count As Long
-            Get
-                Return CellCount
             End Get
         End Property
 
@@ -179,11 +169,16 @@ Namespace Microsoft.Office.Interop.Excel
 
         ' The common value of the cells, or Null when they differ.
         Private Function ReadContent(convert As Func(Of Object, Object)) As Object
-            Dim first As Object = Nothing, seen As Boolean = False
             Dim stored As List(Of Range) = StoredCells()
-            If stored.Count < CellCount Then first = convert(Nothing) : seen = True
-            For Each cell As Range In stored
-                Dim v As Object = convert(cell.ContentAt(cell.Row1, cell.Col1))
+            Dim values As IEnumerable(Of Object) = stored.Select(Function(cell) convert(cell.ContentAt(cell.Row1, cell.Col1)))
+            If stored.Count < Count Then values = {convert(Nothing)}.Concat(values)
+            Return CommonValue(values)
+        End Function
+
+        ' The value all of them have, Null when they differ, Nothing when there is none.
+        Friend Shared Function CommonValue(values As IEnumerable(Of Object)) As Object
+            Dim first As Object = Nothing, seen As Boolean = False
+            For Each v As Object In values
                 If Not seen Then
                     first = v : seen = True
                 ElseIf Not SameValue(first, v) Then
@@ -233,7 +228,7 @@ Namespace Microsoft.Office.Interop.Excel
         ' The formula with its cell references written relative to each cell (R1C1 notation).
         Public Property FormulaR1C1 As Object
             Get
-                Return ReadCells(Function(r, c) ToR1C1(CStr(FormulaText(ContentAt(r, c))), r, c))
+                Return CommonValue(CellList().Select(Function(cell) ToR1C1(CStr(FormulaText(ContentAt(cell.Row1, cell.Col1))), cell.Row1, cell.Col1)))
             End Get
             Set(value As Object)
                 For Each a As Range In Areas
@@ -261,20 +256,6 @@ Namespace Microsoft.Office.Interop.Excel
             If v Is Nothing Then Return ""
             If TypeOf v Is Boolean Then Return If(CBool(v), "TRUE", "FALSE")
             Return Convert.ToString(v, CultureInfo.CurrentCulture)
-        End Function
-
-        ' A reading made cell by cell, for properties that depend on the cell's position.
-        Private Function ReadCells(read As Func(Of Integer, Integer, Object)) As Object
-            Dim first As Object = Nothing, seen As Boolean = False
-            For Each cell As Range In CellList()
-                Dim v As Object = read(cell.Row1, cell.Col1)
-                If Not seen Then
-                    first = v : seen = True
-                ElseIf Not SameValue(first, v) Then
-                    Return DBNull.Value
-                End If
-            Next
-            Return first
         End Function
 
         Private Shared ReadOnly CellReference As New Regex("(?<![A-Za-z0-9_.\]])(\$?)([A-Za-z]{1,3})(\$?)(\d{1,7})(?![A-Za-z0-9_(!])")
@@ -356,7 +337,7 @@ Namespace Microsoft.Office.Interop.Excel
         ' The common format of the cells, or Null. The cells fall into blocks that the same layers
         ' cover; one cell of each block stands for the block.
         Friend Function ReadFormat(prop As String) As Object
-            Dim first As Object = Nothing, seen As Boolean = False
+            Dim values As New List(Of Object)
             For Each a As Range In Areas
                 Dim rows As New SortedSet(Of Integer) From {a.Row1}
                 Dim cols As New SortedSet(Of Integer) From {a.Col1}
@@ -368,17 +349,10 @@ Namespace Microsoft.Office.Interop.Excel
                     If l.Col2 >= a.Col1 AndAlso l.Col2 < a.Col2 Then cols.Add(l.Col2 + 1)
                 Next
                 For Each r As Integer In rows
-                    For Each c As Integer In cols
-                        Dim v As Object = FormatAt(r, c, prop)
-                        If Not seen Then
-                            first = v : seen = True
-                        ElseIf Not SameValue(first, v) Then
-                            Return DBNull.Value
-                        End If
-                    Next
+                    values.AddRange(cols.Select(Function(c) FormatAt(r, c, prop)))
                 Next
             Next
-            Return first
+            Return CommonValue(values)
         End Function
 
         Friend Sub WriteFormat(prop As String, value As Object)
@@ -539,16 +513,16 @@ Namespace Microsoft.Office.Interop.Excel
         ' Selecting needs the range's sheet to be the active one; the sheet group stays as it is.
         Public Sub [Select]()
             If _sheet.Book.ActiveSheetValue IsNot _sheet Then Throw New COMException("Select method of Range class failed", &H800A03EC)
-            _sheet.SelectionValue = Me
-            _sheet.ActiveCellValue = New Range(_sheet, Row1, Col1, Row1, Col1)
+            _sheet.Selection = Me
+            _sheet.ActiveCell = New Range(_sheet, Row1, Col1, Row1, Col1)
             _sheet.Book.SelectedObject = Nothing
         End Sub
 
         ' Activating a cell inside the selection moves only the active cell.
         Public Sub Activate()
             If _sheet.Book.ActiveSheetValue IsNot _sheet Then Throw New COMException("Activate method of Range class failed", &H800A03EC)
-            If Not _sheet.SelectionValue.Contains(Row1, Col1) Then [Select]()
-            _sheet.ActiveCellValue = New Range(_sheet, Row1, Col1, Row1, Col1)
+            If Not _sheet.Selection.Contains(Row1, Col1) Then [Select]()
+            _sheet.ActiveCell = New Range(_sheet, Row1, Col1, Row1, Col1)
         End Sub
 
     End Class

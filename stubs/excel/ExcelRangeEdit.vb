@@ -73,7 +73,7 @@ Namespace Microsoft.Office.Interop.Excel
         ' ---- clipboard ----
 
         Public Sub Copy()
-            _sheet.Book.App.Clipboard = Me
+            _sheet.Book.Application.Clipboard = Me
         End Sub
 
         ' The cells move to the destination; the cells left behind are emptied, with their formats

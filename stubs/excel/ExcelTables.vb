@@ -26,24 +26,14 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Public Class ListObjects
+        Inherits ItemList(Of ListObject)
+
         Private ReadOnly _sheet As Worksheet
-        Friend ReadOnly Items As New List(Of ListObject)
 
         Friend Sub New(sheet As Worksheet)
+            MyBase.New(New List(Of ListObject))
             _sheet = sheet
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Items.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(Index As Integer) As ListObject
-            Get
-                Return Items(Index - 1)
-            End Get
-        End Property
 
         ' SourceType 1 makes the table over the Source range, which has to be on this sheet and may not
         ' overlap another table. The first row is the header row.
@@ -60,7 +50,7 @@ Namespace Microsoft.Office.Interop.Excel
         ' Tabulka1, Tabulka2...: the first number no table of the workbook has.
         Private Function NewTableName() As String
             Dim stem As String
-            Select Case _sheet.Book.App.LanguageSettings.LanguageID(2)
+            Select Case _sheet.Book.Application.LanguageSettings.LanguageID(2)
                 Case 1029 : stem = "Tabulka"
                 Case 1051 : stem = "Tabuľka"
                 Case Else : stem = "Table"
@@ -167,12 +157,6 @@ Namespace Microsoft.Office.Interop.Excel
             _table = table
         End Sub
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _table.Columns.Count
-            End Get
-        End Property
-
         ' By position, or by the column's header text.
         Default Public ReadOnly Property Item(Index As Object) As ListColumn
             Get
@@ -243,12 +227,6 @@ Namespace Microsoft.Office.Interop.Excel
             _items = items
         End Sub
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _items.Count
-            End Get
-        End Property
-
         Default Public ReadOnly Property Item(Index As Integer) As Filter
             Get
                 Return _items(Index - 1)
@@ -290,7 +268,6 @@ Namespace Microsoft.Office.Interop.Excel
 
     ' A table's sort settings; Apply keeps them and moves no rows.
     Public Class Sort
-        Private _rng As Range
         Public ReadOnly Property SortFields As New SortFields
         Public Property Header As Integer
         Public Property MatchCase As Boolean
@@ -298,7 +275,6 @@ Namespace Microsoft.Office.Interop.Excel
         Public Property SortMethod As Integer
 
         Public Sub SetRange(Rng As Range)
-            _rng = Rng
         End Sub
 
         Public Sub Apply()
@@ -306,27 +282,19 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Public Class SortFields
-        Private ReadOnly _items As New List(Of SortField)
+        Inherits ItemList(Of SortField)
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _items.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(Index As Integer) As SortField
-            Get
-                Return _items(Index - 1)
-            End Get
-        End Property
+        Friend Sub New()
+            MyBase.New(New List(Of SortField))
+        End Sub
 
         Public Sub Clear()
-            _items.Clear()
+            Items.Clear()
         End Sub
 
         Public Function Add(Key As Range, Optional SortOn As Object = 0, Optional Order As Object = 1, Optional DataOption As Object = 0) As SortField
             Dim made As New SortField With {.Key = Key, .SortOn = CInt(SortOn), .Order = CInt(Order)}
-            _items.Add(made)
+            Items.Add(made)
             Return made
         End Function
     End Class

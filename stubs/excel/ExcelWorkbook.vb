@@ -18,12 +18,6 @@ Namespace Microsoft.Office.Interop.Excel
             _window = New Window(Me)
         End Sub
 
-        Friend ReadOnly Property App As Application
-            Get
-                Return _app
-            End Get
-        End Property
-
         Public ReadOnly Property Application As Application
             Get
                 Return _app
@@ -216,7 +210,7 @@ Namespace Microsoft.Office.Interop.Excel
                 ws = SheetNamed(text.Substring(0, bang).Trim("'"c))
                 text = text.Substring(bang + 1)
             End If
-            Return ws.GetRange(text)
+            Return ws.Range(text)
         End Function
     End Class
 
@@ -253,19 +247,11 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Partial Public Class VPageBreaks
-        Private ReadOnly _items As New List(Of VPageBreak)
+        Inherits ItemList(Of VPageBreak)
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _items.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(Index As Integer) As VPageBreak
-            Get
-                Return _items(Index - 1)
-            End Get
-        End Property
+        Friend Sub New()
+            MyBase.New(New List(Of VPageBreak))
+        End Sub
     End Class
 
     Partial Public Class VPageBreak

@@ -16,14 +16,14 @@ Namespace Microsoft.Office.Interop.Excel
         Friend ReadOnly Edges As New Dictionary(Of String, BorderLine)
         Friend ReadOnly MergeAreas As New List(Of Range)
         Friend ReadOnly Comments As New Dictionary(Of Long, Comment)
-        Friend SelectionValue As Range
-        Friend ActiveCellValue As Range
+        Friend Selection As Range
+        Friend ActiveCell As Range
 
         Friend Sub New(book As Workbook, sheetName As String)
             _book = book
             Name = sheetName
-            SelectionValue = GetRange("A1")
-            ActiveCellValue = SelectionValue
+            Selection = Range("A1")
+            ActiveCell = Selection
         End Sub
 
         Friend ReadOnly Property Book As Workbook
@@ -39,8 +39,8 @@ Namespace Microsoft.Office.Interop.Excel
         End Function
 
         ' "C4", "$B$4:$H$25", "C:C", "D:H", "3:3", "R5C8"; any case.
-        Friend Function GetRange(address As String) As Range
-            Dim text As String = address.Replace("$", "").Trim().ToUpperInvariant()
+        Public Function Range(Cell1 As String) As Range
+            Dim text As String = Cell1.Replace("$", "").Trim().ToUpperInvariant()
             Dim parts As String() = text.Split(":"c)
             If parts.Length > 2 Then Throw New COMException("Method 'Range' of object '_Worksheet' failed", &H800A03EC)
             Dim r1, c1, r2, c2 As Integer
@@ -93,10 +93,6 @@ Namespace Microsoft.Office.Interop.Excel
             Return s
         End Function
 
-        Public Function Range(Cell1 As String) As Range
-            Return GetRange(Cell1)
-        End Function
-
         Public ReadOnly Property Cells As Range
             Get
                 Return New Range(Me, 1, 1, MaxRow, MaxCol)
@@ -109,7 +105,7 @@ Namespace Microsoft.Office.Interop.Excel
                 If TypeOf Index Is String Then
                     Dim text As String = CStr(Index)
                     If Not text.Contains(":") Then text = text & ":" & text
-                    Return GetRange(text)
+                    Return Range(text)
                 End If
                 Dim c As Integer = CInt(Index)
                 Return New Range(Me, 1, c, MaxRow, c)
@@ -119,19 +115,7 @@ Namespace Microsoft.Office.Interop.Excel
         ' Rows("17:17").
         Public ReadOnly Property Rows(Index As String) As Range
             Get
-                Return GetRange(Index)
-            End Get
-        End Property
-
-        Friend ReadOnly Property Selection As Range
-            Get
-                Return SelectionValue
-            End Get
-        End Property
-
-        Friend ReadOnly Property ActiveCell As Range
-            Get
-                Return ActiveCellValue
+                Return Range(Index)
             End Get
         End Property
 
@@ -168,9 +152,9 @@ Namespace Microsoft.Office.Interop.Excel
         ' Pastes what was copied at the selection, contents and formats as they are; a copy of whole
         ' columns brings their widths.
         Public Sub Paste()
-            Dim source As Range = _book.App.Clipboard
+            Dim source As Range = _book.Application.Clipboard
             If source Is Nothing Then Throw New COMException("Paste method of Worksheet class failed", &H800A03EC)
-            source.CopyTo(SelectionValue, source.Row1 = 1 AndAlso source.Row2 = MaxRow)
+            source.CopyTo(Selection, source.Row1 = 1 AndAlso source.Row2 = MaxRow)
         End Sub
 
         Public ReadOnly Property ProtectContents As Boolean

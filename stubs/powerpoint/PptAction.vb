@@ -57,23 +57,11 @@ Namespace Microsoft.Office.Interop.PowerPoint
     End Class
 
     Public Class Hyperlinks
-        Private ReadOnly seznam As List(Of Hyperlink)
+        Inherits Polozky(Of Hyperlink)
 
         Friend Sub New(seznam As List(Of Hyperlink))
-            Me.seznam = seznam
+            MyBase.New(seznam)
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return seznam.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(Index As Integer) As Hyperlink
-            Get
-                Return seznam(Index - 1)
-            End Get
-        End Property
     End Class
 
     ' Item 1 acts on a mouse click (ppMouseClick), item 2 on the mouse passing over (ppMouseOver).

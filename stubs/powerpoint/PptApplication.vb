@@ -92,7 +92,7 @@ Namespace Microsoft.Office.Core
             End Get
         End Property
 
-        Public Function FindControl(Optional Type As Object = Nothing, Optional Id As Integer = 0) As CommandBarControl
+        Public Function FindControl(Id As Integer) As CommandBarControl
             If Not ovladace.ContainsKey(Id) Then ovladace(Id) = New CommandBarControl
             Return ovladace(Id)
         End Function

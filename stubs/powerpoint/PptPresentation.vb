@@ -146,7 +146,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
             SlideID = Presentation.NoveSlideId()
         End Sub
 
-        Public ReadOnly Property SlideIndex As Integer
+        Friend ReadOnly Property SlideIndex As Integer
             Get
                 Return Parent.Slides.Seznam.IndexOf(Me) + 1
             End Get
@@ -212,9 +212,13 @@ Namespace Microsoft.Office.Interop.PowerPoint
         End Property
     End Class
 
-    ' Comments are only read and deleted; none is ever added.
-    Partial Public Class Comments
-        Friend ReadOnly Seznam As New List(Of Comment)
+    ' The count and the items, counted from 1, of a collection: its own list or one it shows.
+    Public MustInherit Class Polozky(Of T)
+        Friend ReadOnly Seznam As List(Of T)
+
+        Friend Sub New(Optional seznam As List(Of T) = Nothing)
+            Me.Seznam = If(seznam, New List(Of T))
+        End Sub
 
         Public ReadOnly Property Count As Integer
             Get
@@ -222,11 +226,16 @@ Namespace Microsoft.Office.Interop.PowerPoint
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(Index As Integer) As Comment
+        Default Public ReadOnly Property Item(Index As Integer) As T
             Get
                 Return Seznam(Index - 1)
             End Get
         End Property
+    End Class
+
+    ' Comments are only read and deleted; none is ever added.
+    Partial Public Class Comments
+        Inherits Polozky(Of Comment)
     End Class
 
     Partial Public Class Comment
@@ -305,24 +314,12 @@ Namespace Microsoft.Office.Interop.PowerPoint
     End Class
 
     Partial Public Class CustomLayouts
+        Inherits Polozky(Of CustomLayout)
         Friend ReadOnly Master As Master
-        Friend ReadOnly Seznam As New List(Of CustomLayout)
 
         Friend Sub New(master As Master)
             Me.Master = master
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Seznam.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(Index As Object) As CustomLayout
-            Get
-                Return Seznam(CInt(Index) - 1)
-            End Get
-        End Property
 
         ' A new layout holds no shapes.
         Public Function Add(Index As Integer) As CustomLayout
@@ -354,9 +351,8 @@ Namespace Microsoft.Office.Interop.PowerPoint
             Master.CustomLayouts.Seznam.Remove(Me)
         End Sub
 
-        ' Selects the layout in the window (in the slide master view).
+        ' Selects the layout in the slide master view; nothing reads which layout is selected.
         Public Sub [Select]()
-            Master.Prezentace.Okno.Oznaceni.Rozlozeni = Me
         End Sub
 
         ' The copy, with copies of the shapes, comes right after the layout.
@@ -387,24 +383,12 @@ Namespace Microsoft.Office.Interop.PowerPoint
     End Class
 
     Partial Public Class ColorSchemes
-        Private ReadOnly seznam As New List(Of ColorScheme)
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return seznam.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(Index As Integer) As ColorScheme
-            Get
-                Return seznam(Index - 1)
-            End Get
-        End Property
+        Inherits Polozky(Of ColorScheme)
 
         ' Adds a copy of the scheme.
         Public Function Add(Scheme As ColorScheme) As ColorScheme
             Dim kopie = Kopirovani.Zkopiruj(Scheme)
-            seznam.Add(kopie)
+            Seznam.Add(kopie)
             Return kopie
         End Function
     End Class
@@ -460,23 +444,11 @@ Namespace Microsoft.Office.Interop.PowerPoint
     End Class
 
     Partial Public Class DocumentWindows
-        Private ReadOnly seznam As List(Of DocumentWindow)
+        Inherits Polozky(Of DocumentWindow)
 
         Friend Sub New(okna As IEnumerable(Of DocumentWindow))
-            seznam = okna.ToList()
+            MyBase.New(okna.ToList())
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return seznam.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(Index As Integer) As DocumentWindow
-            Get
-                Return seznam(Index - 1)
-            End Get
-        End Property
     End Class
 
     ' The window of a presentation: its view and what is selected in it.
@@ -535,8 +507,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Private ReadOnly okno As DocumentWindow
         Private _snimek As Slide
         Friend ReadOnly Tvary As New List(Of Shape)
-        ' The layout selected in the slide master view.
-        Friend Rozlozeni As CustomLayout
 
         Friend Sub New(okno As DocumentWindow)
             Me.okno = okno

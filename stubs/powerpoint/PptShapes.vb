@@ -4,25 +4,13 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
     ' The shapes of one slide, master or custom layout, in z-order (item 1 is at the back).
     Partial Public Class Shapes
+        Inherits Polozky(Of Shape)
         ' The slide, master or custom layout that holds these shapes.
         Friend ReadOnly Parent As Object
-        Friend ReadOnly Seznam As New List(Of Shape)
 
         Friend Sub New(parent As Object)
             Me.Parent = parent
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Seznam.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(Index As Integer) As Shape
-            Get
-                Return Seznam(Index - 1)
-            End Get
-        End Property
 
         ' Appends a new shape of the given type on top, with a unique ID and the name PowerPoint
         ' gives it from its kind and ID ("Picture 3" for ID 4).
@@ -67,7 +55,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
                 .Name = FontName
                 .Size = FontSize
                 .Bold = FontBold
-                .Italic = FontItalic
             End With
             Return s
         End Function
@@ -90,7 +77,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
         ' A placeholder of a layout; its position and size stay 0 until set.
         Public Function AddPlaceholder(Type As Integer) As Shape
             Dim s = Pridej(14, "Placeholder", 0, 0, 0, 0)
-            s.Zastupce = New PlaceholderFormat With {.Typ = Type}
+            s.Zastupce = New PlaceholderFormat
             Return s
         End Function
 
@@ -282,8 +269,8 @@ Namespace Microsoft.Office.Interop.PowerPoint
             Seznam = tvary.ToList()
         End Sub
 
-        Public Sub [Select](Optional Replace As Integer = -1)
-            If Seznam.Count > 0 Then Seznam(0).Prezentace.Okno.Oznaceni.Oznac(Seznam, Replace <> 0)
+        Public Sub [Select]()
+            If Seznam.Count > 0 Then Seznam(0).Prezentace.Okno.Oznaceni.Oznac(Seznam, True)
         End Sub
 
         ' The shapes become one group shape (msoGroup) where the topmost of them was.
@@ -323,7 +310,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
     End Class
 
     Partial Public Class ConnectorFormat
-        Friend Zacatek As Shape
         Private _endConnectedShape As Shape
 
         ' msoConnectorStraight 1, msoConnectorElbow 2, msoConnectorCurve 3.
@@ -335,8 +321,8 @@ Namespace Microsoft.Office.Interop.PowerPoint
             End Get
         End Property
 
+        ' Only the end's shape is read back.
         Public Sub BeginConnect(ConnectedShape As Shape, ConnectionSite As Integer)
-            Zacatek = ConnectedShape
         End Sub
 
         Public Sub EndConnect(ConnectedShape As Shape, ConnectionSite As Integer)
@@ -345,8 +331,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
     End Class
 
     Partial Public Class PlaceholderFormat
-        ' The ppPlaceholder type it was added as.
-        Friend Typ As Integer
         ' The kind of object the placeholder holds: msoAutoShape (1) while it holds none.
         Public Property ContainedType As Integer = 1
     End Class

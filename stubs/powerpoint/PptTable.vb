@@ -72,23 +72,11 @@ Namespace Microsoft.Office.Interop.PowerPoint
     End Class
 
     Public Class Rows
-        Private ReadOnly tabulka As Table
+        Inherits Polozky(Of Row)
 
         Friend Sub New(tabulka As Table)
-            Me.tabulka = tabulka
+            MyBase.New(tabulka.Radky)
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return tabulka.Radky.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(Index As Integer) As Row
-            Get
-                Return tabulka.Radky(Index - 1)
-            End Get
-        End Property
     End Class
 
     Public Class Row
@@ -117,23 +105,11 @@ Namespace Microsoft.Office.Interop.PowerPoint
     End Class
 
     Public Class Columns
-        Private ReadOnly tabulka As Table
+        Inherits Polozky(Of Column)
 
         Friend Sub New(tabulka As Table)
-            Me.tabulka = tabulka
+            MyBase.New(tabulka.Sloupce)
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return tabulka.Sloupce.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(Index As Integer) As Column
-            Get
-                Return tabulka.Sloupce(Index - 1)
-            End Get
-        End Property
     End Class
 
     Public Class Column
@@ -167,23 +143,11 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
     ' The cells of one row.
     Public Class CellRange
-        Private ReadOnly bunky As List(Of Cell)
+        Inherits Polozky(Of Cell)
 
         Friend Sub New(bunky As List(Of Cell))
-            Me.bunky = bunky
+            MyBase.New(bunky)
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return bunky.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(Index As Integer) As Cell
-            Get
-                Return bunky(Index - 1)
-            End Get
-        End Property
     End Class
 
     Public Class Cell

@@ -171,7 +171,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
         End Function
 
         ' Returns the inserted text.
-        Public Function InsertAfter(Optional NewText As String = "") As TextRange
+        Public Function InsertAfter(NewText As String) As TextRange
             Dim konec = Zacatek + Delka
             Ramec.Obsah = Ramec.Obsah.Insert(konec, NewText)
             Return Ramec.TextRange.Characters(konec + 1, NewText.Length)
@@ -228,7 +228,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Public Property Size As Single
         Public Property Name As String = ""
         Public Property Bold As Integer
-        Friend Italic As Integer
         Public Property Subscript As Integer
         Public Property Superscript As Integer
 
