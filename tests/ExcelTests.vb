@@ -1,13 +1,13 @@
 ' The Excel jobs through DefiniceExcel as the lesson form calls them, and the rules of the checks'
 ' helpers (_Funkce) on ranges of an opened workbook.
 Public Class ExcelTests
+    Inherits Zpravy
     Implements IDisposable
 
     Private ReadOnly lekce As String = Path.GetTempFileName()
     Private ReadOnly formular As New Form
     Private ReadOnly excel As New DefiniceExcel
     Private ReadOnly kultura As Globalization.CultureInfo = Thread.CurrentThread.CurrentCulture
-    Private zprav As Integer
 
     Public Sub New()
         DefiniceExcel.currency_symbol = "Kč"
@@ -20,21 +20,6 @@ Public Class ExcelTests
         Thread.CurrentThread.CurrentCulture = kultura
         File.Delete(lekce)
     End Sub
-
-    ' Runs a call that may show the code's message boxes (titled "Upozornění"), closing each once
-    ' it is up, and counts them.
-    Private Function SeZpravami(Of T)(volani As Func(Of T)) As T
-        Using casovac As New System.Windows.Forms.Timer With {.Interval = 100}
-            AddHandler casovac.Tick, Sub()
-                                         For Each okno In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Text = "Upozornění").ToList()
-                                             okno.Close()
-                                             zprav += 1
-                                         Next
-                                     End Sub
-            casovac.Start()
-            Return volani()
-        End Using
-    End Function
 
     Private Sub Otevri(cislo As Integer)
         Assert.True(SeZpravami(Function() excel.CreateApplication(lekce, cislo, formular)))

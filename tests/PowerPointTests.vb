@@ -1,13 +1,13 @@
 ' The PowerPoint jobs through DefinicePowerPoint as the lesson form calls them, and the rules of the
 ' Funkce helpers on the shapes and slides of an opened presentation.
 Public Class PowerPointTests
+    Inherits Zpravy
     Implements IDisposable
 
     Private ReadOnly slozka As String = Path.Combine(Path.GetTempPath(), "ppt_" & Guid.NewGuid().ToString("N"))
     Private ReadOnly lekce As String = Path.Combine(slozka, "lekce.pptx")
     Private ReadOnly formular As New Form
     Private ReadOnly ppt As New DefinicePowerPoint
-    Private zprav As Integer
 
     Public Sub New()
         Directory.CreateDirectory(Path.Combine(slozka, "sluzby"))
@@ -24,21 +24,6 @@ Public Class PowerPointTests
         If DefinicePowerPoint.App IsNot Nothing Then ppt.CloseApplication()
         Directory.Delete(slozka, True)
     End Sub
-
-    ' Runs a call that may show the code's message boxes (titled "Upozornění"), closing each once
-    ' it is up, and counts them.
-    Private Function SeZpravami(Of T)(volani As Func(Of T)) As T
-        Using casovac As New System.Windows.Forms.Timer With {.Interval = 100}
-            AddHandler casovac.Tick, Sub()
-                                         For Each okno In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Text = "Upozornění").ToList()
-                                             okno.Close()
-                                             zprav += 1
-                                         Next
-                                     End Sub
-            casovac.Start()
-            Return volani()
-        End Using
-    End Function
 
     Private Function VKulture(Of T)(kultura As String, volani As Func(Of T)) As T
         Dim vlakno = Thread.CurrentThread
