@@ -168,12 +168,17 @@ Public Class ExcelTests
         Assert.False(_Funkce.OverFormatMena(list, "G5:G24", "#,##0"))
         Assert.True(_Funkce.porovnani_formatu(list, "G5", "G6:G8"))
         Assert.False(_Funkce.porovnani_formatu(list, "G5", "G6:G10"))
+        ' Another fill colour, which may have the same nearest palette colour (ColorIndex).
+        list.Range("G7").Interior.Color = 13421772
+        Assert.False(_Funkce.porovnani_formatu(list, "G5", "G6:G8"))
 
         list.Range("A4:J25").Font.Bold = True
         list.Range("C10:D11").Merge()
         Assert.False(_Funkce.bez_formatovani(Sesit(), "Prodej", "A4:J25"))
         list.Range("A4:J25").ClearFormats()
         Assert.True(_Funkce.bez_formatovani(Sesit(), "Prodej", "A4:J25"))
+        list.Range("A4:J25").Borders(9).LineStyle = 1
+        Assert.False(_Funkce.bez_formatovani(Sesit(), "Prodej", "A4:J25"))
     End Sub
 
 End Class

@@ -1,7 +1,7 @@
 Module KontrolaLekce10
     Private pole() As String = {"leden", "únor", "březen"}
     ''' <summary>
-    ''' mujbook is untyped, so every Excel member below is resolved late at run time.
+    ''' mujbook is a late-bound Object, so every Excel member below is resolved late at run time.
     ''' </summary>
     Function Kontrola10(ByVal CisloUkolu As Integer, ByVal mujbook As Object) As String
         Dim vysledek As String = ""

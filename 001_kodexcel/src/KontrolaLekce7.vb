@@ -1,7 +1,7 @@
 Module KontrolaLekce7
 
     ''' <summary>
-    ''' Checks one lesson task against the open workbook. mujbook is untyped, so every sheet, range
+    ''' Checks one lesson task against the open workbook. mujbook is a late-bound Object, so every sheet, range
     ''' and property is resolved at run time, and a missing sheet or absent member only shows up as
     ''' an exception that the Catch below swallows.
     ''' </summary>

@@ -7,7 +7,7 @@ Module _Funkce
     ''' a caller that only evaluates an Excel member through it fails only when that member throws.
     ''' </summary>
     Function OdstranMezery(ByVal text As Object) As String
-        If text Is Nothing OrElse IsDBNull(text) Then Return ""
+        If text Is Nothing Or IsDBNull(text) Then Return ""
         Return text.ToString().Replace(" ", "")
     End Function
 
@@ -16,8 +16,8 @@ Module _Funkce
     ''' Null (a multi-cell Text with differing cells) or Nothing never matches.
     ''' </summary>
     Function Porovnej_text(ByVal text As Object, ByVal vzor As String) As Boolean
-        If text Is Nothing OrElse IsDBNull(text) Then Return False
-        Return String.Equals(OdstranMezery(text), OdstranMezery(vzor), StringComparison.OrdinalIgnoreCase)
+        If text Is Nothing Or IsDBNull(text) Then Return False
+        Return OdstranMezery(text).ToLower = OdstranMezery(vzor).ToLower
     End Function
 
     ''' <summary>
@@ -25,14 +25,13 @@ Module _Funkce
     ''' Operand order, spaces, number form and $ all count, so callers list each accepted variant.
     ''' </summary>
     Function Porovnej_formula(ByVal text As Object, ByVal vzor As String) As Boolean
-        If text Is Nothing OrElse IsDBNull(text) Then Return False
-        Return String.Equals(text.ToString(), vzor, StringComparison.OrdinalIgnoreCase)
+        If text Is Nothing Or IsDBNull(text) Then Return False
+        Return text.ToString().ToLower = vzor.ToLower
     End Function
 
     ' Excel vrací Null pro vícebuněčnou oblast s různými hodnotami: ta se neshoduje s ničím.
     Private Function Stejne(ByVal a As Object, ByVal b As Object) As Boolean
         If IsDBNull(a) Or IsDBNull(b) Then Return False
-        If a Is Nothing Or b Is Nothing Then Return a Is b
         Return a = b
     End Function
 
@@ -43,23 +42,24 @@ Module _Funkce
     ''' </summary>
     Function OverFormatMena(ByVal list As Object, ByVal adresa As String, ByVal vzor As String) As Boolean
         Dim f As Object = list.Range(adresa).NumberFormat
-        If f Is Nothing OrElse IsDBNull(f) Then Return False
+        If IsDBNull(f) Then Return False
         Dim format As String = f.ToString()
-        If format.IndexOf("Kč") < 0 AndAlso list.Range(adresa).NumberFormatLocal.IndexOf("Kč") < 0 Then Return False
+        If format.IndexOf("Kč") < 0 And list.Range(adresa).NumberFormatLocal.IndexOf("Kč") < 0 Then Return False
         ' Číselný vzor prvního oddílu: bez [$Kč-405], textů v uvozovkách a ostatních znaků.
         Return System.Text.RegularExpressions.Regex.Replace(format.Split(";"c)(0), "\[[^\]]*\]|""[^""]*""|[^#0,.]", "") = vzor
     End Function
 
     ''' <summary>
     ''' True when the target range (one cell or a block) has the source cell's format, as a paste of
-    ''' formats leaves it: number format, font, fill, alignment, merging and the four edges.
+    ''' formats leaves it: number format, font and its colour, fill colour and pattern, alignment,
+    ''' merging and the four edges.
     ''' </summary>
     Function porovnani_formatu(ByVal list As Object, ByVal zdroj As String, ByVal cil As String) As Boolean
         Dim z As Object = list.Range(zdroj)
         Dim c As Object = list.Range(cil)
         If Not (Stejne(z.NumberFormat, c.NumberFormat) And Stejne(z.Font.Name, c.Font.Name) And Stejne(z.Font.Size, c.Font.Size) _
-            And Stejne(z.Font.Bold, c.Font.Bold) And Stejne(z.Font.Italic, c.Font.Italic) _
-            And Stejne(z.Interior.ColorIndex, c.Interior.ColorIndex) And Stejne(z.Interior.Pattern, c.Interior.Pattern) _
+            And Stejne(z.Font.Bold, c.Font.Bold) And Stejne(z.Font.Italic, c.Font.Italic) And Stejne(z.Font.Color, c.Font.Color) _
+            And Stejne(z.Interior.Color, c.Interior.Color) And Stejne(z.Interior.Pattern, c.Interior.Pattern) _
             And Stejne(z.HorizontalAlignment, c.HorizontalAlignment) And Stejne(z.VerticalAlignment, c.VerticalAlignment) _
             And Stejne(z.WrapText, c.WrapText) And Stejne(z.MergeCells, c.MergeCells)) Then Return False
         ' 7 až 10 jsou levý, horní, dolní a pravý okraj.
@@ -94,13 +94,14 @@ Module _Funkce
     ''' <summary>
     ''' True when the whole range has Excel's default formatting, as ClearFormats or Clear leaves
     ''' it: General number format, general/bottom alignment (1, -4107), horizontal text (-4128), no
-    ''' wrap, no merge, no bold or italic and no fill (-4142).
+    ''' wrap, no merge, no bold or italic, no fill (-4142) and no border (zadne_ohraniceni).
     ''' </summary>
     Function bez_formatovani(ByVal sesit As Object, ByVal list As String, ByVal adresa As String) As Boolean
         Dim r As Object = sesit.Sheets(list).Range(adresa)
         Return Stejne(r.NumberFormat, "General") And Stejne(r.HorizontalAlignment, 1) And Stejne(r.VerticalAlignment, -4107) _
             And Stejne(r.Orientation, -4128) And Stejne(r.WrapText, False) And Stejne(r.MergeCells, False) _
-            And Stejne(r.Font.Bold, False) And Stejne(r.Font.Italic, False) And Stejne(r.Interior.ColorIndex, -4142)
+            And Stejne(r.Font.Bold, False) And Stejne(r.Font.Italic, False) And Stejne(r.Interior.ColorIndex, -4142) _
+            And zadne_ohraniceni(sesit.Sheets(list), adresa)
     End Function
 
     ''' <summary>

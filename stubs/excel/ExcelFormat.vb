@@ -107,6 +107,12 @@ Namespace Microsoft.Office.Interop.Excel
                 _write("ThemeColor", value)
             End Set
         End Property
+
+        Public ReadOnly Property Color As Object
+            Get
+                Return _read("Color")
+            End Get
+        End Property
     End Class
 
     Partial Public Class Interior
@@ -140,6 +146,15 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
             Set(value As Object)
                 _range.WriteFormat("Interior.ColorIndex", value)
+            End Set
+        End Property
+
+        Public Property Color As Object
+            Get
+                Return _range.ReadFormat("Interior.Color")
+            End Get
+            Set(value As Object)
+                _range.WriteFormat("Interior.Color", value)
             End Set
         End Property
 

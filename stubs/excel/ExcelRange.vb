@@ -309,6 +309,8 @@ Namespace Microsoft.Office.Interop.Excel
                 Case "Font.ThemeColor" : Return 2
                 Case "Interior.ColorIndex", "Interior.Pattern" : Return -4142
                 Case "Interior.TintAndShade" : Return 0.0
+                Case "Interior.Color" : Return 16777215
+                Case "Font.Color" : Return 0
                 Case "HorizontalAlignment" : Return 1
                 Case "VerticalAlignment" : Return -4107
                 Case "Orientation" : Return -4128
