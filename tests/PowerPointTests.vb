@@ -105,6 +105,31 @@ Public Class PowerPointTests
         Assert.Equal("Ano", ppt.KontrolaUkolu(lekceCislo, ukol))
     End Sub
 
+    ' The second task of a pair differs from the first only in the text unit, the text level or the
+    ' layout shown in master view, which its check reads back.
+    <Theory>
+    <InlineData(2, 7, 8)>
+    <InlineData(2, 17, 18)>
+    <InlineData(2, 23, 24)>
+    <InlineData(3, 22, 23)>
+    <InlineData(3, 24, 25)>
+    <InlineData(8, 1, 7)>
+    <InlineData(8, 7, 15)>
+    Public Sub Druhy_ukol_dvojice_neprojde_po_prvnim(lekceCislo As Integer, prvni As Integer, druhy As Integer)
+        Assert.True(ppt.CreateApplication(lekce, lekceCislo, formular))
+        Dim pres = GetType(DefinicePowerPoint).GetField("Pres", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(ppt)
+        For snimek = 1 To 4
+            For i = 1 To 3
+                pres.Slides(snimek).Shapes.AddTextbox(1, 10, 60 * i, 300, 40).TextFrame.TextRange.Text = "Odstavec 1" & vbCr & "Odstavec 2"
+            Next
+            pres.Designs(1).SlideMaster.CustomLayouts.Add(snimek)
+        Next
+        ppt.ProvedUkol(lekceCislo, prvni)
+        Assert.Equal("", ppt.KontrolaUkolu(lekceCislo, druhy))
+        ppt.ProvedUkol(lekceCislo, druhy)
+        Assert.Equal("Ano", ppt.KontrolaUkolu(lekceCislo, druhy))
+    End Sub
+
     <Fact>
     Public Sub Nezadany_ukol_hlasi_chybu()
         Assert.True(ppt.CreateApplication(lekce, 1, formular))

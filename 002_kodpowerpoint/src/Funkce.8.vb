@@ -108,15 +108,19 @@ Partial Module Funkce
 
     ''' <summary>
     ''' True when shape objekt of slide snimek has at least one effect in the main sequence and every
-    ''' one of them has EffectType typ and Direction smer. An effect added by text level can give
-    ''' one effect per paragraph, so all of them are read.
+    ''' one of them has EffectType typ and Direction smer, and, when uroven is given, is built by
+    ''' that text level. An effect added by text level can give one effect per paragraph, so all of
+    ''' them are read.
     ''' </summary>
-    Public Function OverAnimace(ByVal mojepres As Object, ByVal snimek As Integer, ByVal objekt As Integer, ByVal typ As Integer, ByVal smer As Integer) As Boolean
+    Public Function OverAnimace(ByVal mojepres As Object, ByVal snimek As Integer, ByVal objekt As Integer, ByVal typ As Integer, ByVal smer As Integer, Optional ByVal uroven As Object = Nothing) As Boolean
         Dim animace As Object = NajdiAnimace(mojepres, snimek, objekt)
         If animace.count = 0 Then Return False
         For Each j As Integer In animace
             With mojepres.Slides(snimek).TimeLine.MainSequence(j)
                 If .EffectType <> typ Or .EffectParameters.Direction <> smer Then Return False
+                If uroven IsNot Nothing Then
+                    If .EffectInformation.BuildByLevelEffect <> uroven Then Return False
+                End If
             End With
         Next
         Return True

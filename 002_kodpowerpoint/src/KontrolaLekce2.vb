@@ -30,11 +30,13 @@ Module KontrolaLekce2
                 Case 6
                     If mojepres.Slides(1).Shapes(2).TextFrame2.TextRange.Font.Spacing = 3 Then vysledek = "Ano"
                 Case 7, 8
-                    ' The conversion to a text unit effect in task 8 keeps the effect type, and the
-                    ' text unit is not read back, so both tasks check the effect of task 7.
+                    ' The conversion to a text unit effect in task 8 keeps the effect type of task 7
+                    ' and animates the text by character.
                     Dim animace = NajdiAnimace(mojepres, 1, 2)
                     If animace.count >= 1 Then
-                        If mojepres.Slides(1).TimeLine.MainSequence(animace(0)).EffectType = 48 Then vysledek = "Ano"
+                        With mojepres.Slides(1).TimeLine.MainSequence(animace(0))
+                            If .EffectType = 48 And (CisloUkolu = 7 Or .EffectInformation.TextUnitEffect = msoAnimTextUnitEffectByCharacter) Then vysledek = "Ano"
+                        End With
                     End If
                 Case 9
                     If Not zjisti_zda_bezi_prezentace(mojepres) Then
@@ -67,9 +69,8 @@ Module KontrolaLekce2
                     ' RelativeSize is a single-precision number, so it is rounded before comparing.
                     If Math.Round(mojepres.Slides(2).Shapes(2).TextFrame.TextRange.ParagraphFormat.Bullet.RelativeSize, 2) = 0.8 Then vysledek = "Ano"
                 Case 17, 18
-                    ' The tasks differ only in the text level the effect is built by, which is not
-                    ' read back.
-                    If OverAnimace(mojepres, 2, 2, 2, 4) Then vysledek = "Ano"
+                    ' The tasks differ only in the text level the effect is built by.
+                    If OverAnimace(mojepres, 2, 2, 2, 4, If(CisloUkolu = 17, msoAnimateTextByFirstLevel, msoAnimateTextByAllLevels)) Then vysledek = "Ano"
                 Case 19
                     If Not zjisti_zda_bezi_prezentace(mojepres) Then
                         If mojepres.Windows(1).Selection.SlideRange.SlideIndex = 3 Then vysledek = "Ano"
@@ -85,7 +86,7 @@ Module KontrolaLekce2
                 Case 22
                     If OverAnimace(mojepres, 3, 1, 2, 1) Then vysledek = "Ano"
                 Case 23, 24
-                    If OverAnimace(mojepres, 3, 2, 2, 4) Then vysledek = "Ano"
+                    If OverAnimace(mojepres, 3, 2, 2, 4, If(CisloUkolu = 23, msoAnimateTextByFirstLevel, msoAnimateTextBySecondLevel)) Then vysledek = "Ano"
                 Case 25
                     If zjisti_zda_bezi_prezentace(mojepres) Then vysledek = "Ano"
                 Case Else

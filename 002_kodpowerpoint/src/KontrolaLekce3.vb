@@ -85,11 +85,10 @@ Module KontrolaLekce3
                 Case 21
                     If mojepres.Slides(4).Shapes(3).TextFrame.TextRange.Lines(1).ParagraphFormat.Bullet.StartValue = 7 Then vysledek = "Ano"
                 Case 22, 23
-                    ' The tasks differ only in the text level the effect is built by, which is not
-                    ' read back.
-                    If OverAnimace(mojepres, 4, 2, 2, 4) Then vysledek = "Ano"
+                    ' The tasks differ only in the text level the effect is built by.
+                    If OverAnimace(mojepres, 4, 2, 2, 4, If(CisloUkolu = 22, msoAnimateTextByFirstLevel, msoAnimateTextByAllLevels)) Then vysledek = "Ano"
                 Case 24, 25
-                    If OverAnimace(mojepres, 4, 3, 2, 2) Then vysledek = "Ano"
+                    If OverAnimace(mojepres, 4, 3, 2, 2, If(CisloUkolu = 24, msoAnimateTextByFirstLevel, msoAnimateTextByAllLevels)) Then vysledek = "Ano"
                 Case 26
                     If zjisti_zda_bezi_prezentace(mojepres) Then vysledek = "Ano"
                 Case Else

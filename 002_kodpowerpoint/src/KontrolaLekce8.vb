@@ -12,7 +12,9 @@ Module KontrolaLekce8
         Try
             Select Case CisloUkolu
                 Case 1, 7, 15
-                    If over_zobrazeni(mojepres, ppViewSlideMaster) Then vysledek = "Ano"
+                    ' The master view, showing the layout that the task's step selects.
+                    Dim rozlozeni As Integer = If(CisloUkolu = 1, 1, If(CisloUkolu = 7, 2, 4))
+                    If over_zobrazeni(mojepres, ppViewSlideMaster) And mojepres.Windows(1).View.Slide.Index = rozlozeni Then vysledek = "Ano"
                 Case 2
                     With mojepres.Designs(1).SlideMaster.CustomLayouts
                         If .Count = 4 And .Item(4).Name = "Vlastní rozložení" Then vysledek = "Ano"

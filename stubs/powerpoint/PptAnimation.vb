@@ -1,5 +1,5 @@
 ' Stand-in for Microsoft PowerPoint: the animations of a slide or master (TimeLine, MainSequence,
-' Effect with its Timing and EffectParameters). It keeps the effects the code adds, each with the
+' Effect with its Timing, EffectParameters and EffectInformation). It keeps the effects the code adds, each with the
 ' shape it animates; it plays nothing, and a deleted shape takes its effects with it.
 Namespace Microsoft.Office.Interop.PowerPoint
 
@@ -66,12 +66,14 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Public Function AddEffect(Shape As Shape, effectId As Integer, Optional Level As Integer = 0) As Effect
             Uklid()
             Dim e As New Effect(Me, Shape, effectId)
+            e.EffectInformation.BuildByLevelEffect = Level
             Seznam.Add(e)
             Return e
         End Function
 
-        ' The effect stays as it is: the text units are a matter of playback.
+        ' The effect now plays by the text unit given.
         Public Function ConvertToTextUnitEffect(Effect As Effect, unitEffect As Integer) As Effect
+            Effect.EffectInformation.TextUnitEffect = unitEffect
             Return Effect
         End Function
 
@@ -85,6 +87,8 @@ Namespace Microsoft.Office.Interop.PowerPoint
                 kopie.Timing.TriggerType = e.Timing.TriggerType
                 kopie.Timing.TriggerDelayTime = e.Timing.TriggerDelayTime
                 kopie.EffectParameters.Direction = e.EffectParameters.Direction
+                kopie.EffectInformation.BuildByLevelEffect = e.EffectInformation.BuildByLevelEffect
+                kopie.EffectInformation.TextUnitEffect = e.EffectInformation.TextUnitEffect
                 kopie.Exit = e.Exit
                 Seznam.Add(kopie)
             Next
@@ -104,6 +108,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Public ReadOnly Property EffectType As Integer
         Public ReadOnly Property Timing As New Timing
         Public ReadOnly Property EffectParameters As New EffectParameters
+        Public ReadOnly Property EffectInformation As New EffectInformation
         ' msoTrue (-1) for an exit effect.
         Public Property [Exit] As Integer
 
@@ -126,6 +131,13 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
     Public Class EffectParameters
         Public Property Direction As Integer
+    End Class
+
+    ' The text level the effect builds by (AddEffect's Level, msoAnimateLevelNone = 0 without one)
+    ' and its text unit (msoAnimTextUnitEffectByParagraph = 0 until converted).
+    Public Class EffectInformation
+        Public Property BuildByLevelEffect As Integer
+        Public Property TextUnitEffect As Integer
     End Class
 
 End Namespace

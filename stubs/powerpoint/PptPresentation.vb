@@ -351,8 +351,16 @@ Namespace Microsoft.Office.Interop.PowerPoint
             Master.CustomLayouts.Seznam.Remove(Me)
         End Sub
 
-        ' Selects the layout in the slide master view; nothing reads which layout is selected.
+        ' Its 1-based position among the master's layouts.
+        Public ReadOnly Property Index As Integer
+            Get
+                Return Master.CustomLayouts.Seznam.IndexOf(Me) + 1
+            End Get
+        End Property
+
+        ' Selects the layout, which the slide master view then shows.
         Public Sub [Select]()
+            Master.Prezentace.Okno.Rozlozeni = Me
         End Sub
 
         ' The copy, with copies of the shapes, comes right after the layout.
@@ -455,6 +463,8 @@ Namespace Microsoft.Office.Interop.PowerPoint
     Partial Public Class DocumentWindow
         Friend ReadOnly Prezentace As Presentation
         Friend ReadOnly Oznaceni As Selection
+        ' The layout last selected.
+        Friend Rozlozeni As CustomLayout
 
         Friend Sub New(prezentace As Presentation)
             Me.Prezentace = prezentace
@@ -492,6 +502,14 @@ Namespace Microsoft.Office.Interop.PowerPoint
         End Sub
 
         Public Property DisplaySlideMiniature As Integer
+
+        ' In the slide master view (2) the layout last selected, else the slide shown.
+        Public ReadOnly Property Slide As Object
+            Get
+                If okno.ViewType = 2 Then Return okno.Rozlozeni
+                Return okno.Oznaceni.Snimek
+            End Get
+        End Property
 
         ' Shows and selects the slide, which must exist.
         Public Sub GotoSlide(Index As Integer)
