@@ -234,11 +234,7 @@ Namespace Microsoft.Office.Interop.Excel
                 For Each a As Range In Areas
                     For r As Integer = a.Row1 To a.Row2
                         For c As Integer = a.Col1 To a.Col2
-                            If TypeOf value Is String AndAlso CStr(value).StartsWith("=") Then
-                                SetContent(r, c, ToA1(CStr(value), r, c))
-                            Else
-                                SetContent(r, c, value)
-                            End If
+                            SetContent(r, c, value)
                         Next
                     Next
                 Next
@@ -259,7 +255,6 @@ Namespace Microsoft.Office.Interop.Excel
         End Function
 
         Private Shared ReadOnly CellReference As New Regex("(?<![A-Za-z0-9_.\]])(\$?)([A-Za-z]{1,3})(\$?)(\d{1,7})(?![A-Za-z0-9_(!])")
-        Private Shared ReadOnly R1C1Reference As New Regex("(?<![A-Za-z0-9_.])R(\[-?\d+\]|\d+)?C(\[-?\d+\]|\d+)?(?![A-Za-z0-9_(])", RegexOptions.IgnoreCase)
 
         ' Applies a rewrite to the parts of a formula outside its quoted strings.
         Private Shared Function OutsideStrings(formula As String, rewrite As Func(Of String, String)) As String
@@ -280,22 +275,6 @@ Namespace Microsoft.Office.Interop.Excel
                     Dim colText As String = If(m.Groups(1).Value = "$", CStr(c), If(c = col, "", "[" & (c - col) & "]"))
                     Return "R" & rowText & "C" & colText
                 End Function))
-        End Function
-
-        Friend Shared Function ToA1(formula As String, row As Integer, col As Integer) As String
-            Return OutsideStrings(formula, Function(part) R1C1Reference.Replace(part,
-                Function(m)
-                    Dim r As String = Part1C1(m.Groups(1).Value, row, "$")
-                    Dim c As String = Part1C1(m.Groups(2).Value, col, "$")
-                    Dim colNumber As Integer = CInt(c.TrimStart("$"c))
-                    Return If(c.StartsWith("$"), "$", "") & Worksheet.ColumnLetters(colNumber) & r
-                End Function))
-        End Function
-
-        Private Shared Function Part1C1(text As String, origin As Integer, absolute As String) As String
-            If text = "" Then Return CStr(origin)
-            If text.StartsWith("[") Then Return CStr(origin + CInt(text.Trim("["c, "]"c)))
-            Return absolute & text
         End Function
 
         ' ---- formats ----

@@ -42,24 +42,9 @@ Namespace Microsoft.Office.Interop.Excel
             If area.Sheet IsNot _sheet OrElse Items.Exists(Function(t) t.Block.Intersects(CellBlock.OfRange(area))) Then
                 Throw New COMException("A table cannot overlap a range that contains another table.", &H800A03EC)
             End If
-            Dim table As New ListObject(_sheet, CellBlock.OfRange(area), NewTableName())
+            Dim table As New ListObject(_sheet, CellBlock.OfRange(area))
             Items.Add(table)
             Return table
-        End Function
-
-        ' Tabulka1, Tabulka2...: the first number no table of the workbook has.
-        Private Function NewTableName() As String
-            Dim stem As String
-            Select Case _sheet.Book.Application.LanguageSettings.LanguageID(2)
-                Case 1029 : stem = "Tabulka"
-                Case 1051 : stem = "Tabuľka"
-                Case Else : stem = "Table"
-            End Select
-            Dim n As Integer = 1
-            While _sheet.Book.SheetList.Exists(Function(s) s.ListObjects.Items.Exists(Function(t) String.Equals(t.Name, stem & n, StringComparison.OrdinalIgnoreCase)))
-                n += 1
-            End While
-            Return stem & n
         End Function
     End Class
 
@@ -70,10 +55,9 @@ Namespace Microsoft.Office.Interop.Excel
         Friend Block As CellBlock
         Friend ReadOnly Columns As New List(Of ListColumn)
 
-        Friend Sub New(sheet As Worksheet, block As CellBlock, name As String)
+        Friend Sub New(sheet As Worksheet, block As CellBlock)
             _sheet = sheet
             Me.Block = block
-            Me.Name = name
             FitColumns()
         End Sub
 
@@ -87,7 +71,8 @@ Namespace Microsoft.Office.Interop.Excel
             If Columns.Count > width Then Columns.RemoveRange(width, Columns.Count - width)
         End Sub
 
-        Public Property Name As String
+        ' "" until the code names the table.
+        Public Property Name As String = ""
         Public Property ShowTableStyleFirstColumn As Boolean
         Public Property ShowTableStyleLastColumn As Boolean
         Public ReadOnly Property Sort As New Sort

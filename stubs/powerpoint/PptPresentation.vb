@@ -233,21 +233,9 @@ Namespace Microsoft.Office.Interop.PowerPoint
         End Property
     End Class
 
-    ' Comments are only read and deleted; none is ever added.
+    ' Comments are only counted; none is ever added.
     Partial Public Class Comments
-        Inherits Polozky(Of Comment)
-    End Class
-
-    Partial Public Class Comment
-        Private ReadOnly komentare As Comments
-
-        Friend Sub New(komentare As Comments)
-            Me.komentare = komentare
-        End Sub
-
-        Public Sub Delete()
-            komentare.Seznam.Remove(Me)
-        End Sub
+        Inherits Polozky(Of Object)
     End Class
 
     Partial Public Class HeadersFooters
