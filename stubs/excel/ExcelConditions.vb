@@ -313,17 +313,11 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Public Class IconCriteria
-        Private ReadOnly _items As List(Of IconCriterion)
+        Inherits ItemList(Of IconCriterion)
 
         Friend Sub New(items As List(Of IconCriterion))
-            _items = items
+            MyBase.New(items)
         End Sub
-
-        Default Public ReadOnly Property Item(Index As Integer) As IconCriterion
-            Get
-                Return _items(Index - 1)
-            End Get
-        End Property
     End Class
 
     Public Class IconCriterion

@@ -206,17 +206,11 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Public Class Filters
-        Private ReadOnly _items As List(Of Filter)
+        Inherits ItemList(Of Filter)
 
         Friend Sub New(items As List(Of Filter))
-            _items = items
+            MyBase.New(items)
         End Sub
-
-        Default Public ReadOnly Property Item(Index As Integer) As Filter
-            Get
-                Return _items(Index - 1)
-            End Get
-        End Property
     End Class
 
     ' A column's filter. Excel keeps a plain criterion as a comparison: "Prodej" reads back "=Prodej".

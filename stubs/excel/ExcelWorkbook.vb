@@ -233,13 +233,11 @@ Namespace Microsoft.Office.Interop.Excel
     ' Page breaks. Excel works them out from the page setup and the data; the stand-in makes none, so
     ' there is no break to move or drag off.
     Partial Public Class HPageBreaks
-        Private ReadOnly _items As New List(Of HPageBreak)
+        Inherits ItemList(Of HPageBreak)
 
-        Default Public ReadOnly Property Item(Index As Integer) As HPageBreak
-            Get
-                Return _items(Index - 1)
-            End Get
-        End Property
+        Friend Sub New()
+            MyBase.New(New List(Of HPageBreak))
+        End Sub
     End Class
 
     Partial Public Class HPageBreak

@@ -66,24 +66,18 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
     ' Item 1 acts on a mouse click (ppMouseClick), item 2 on the mouse passing over (ppMouseOver).
     Public Class ActionSettings
+        Inherits Polozky(Of ActionSetting)
         Friend ReadOnly Start As Integer
         Friend ReadOnly Delka As Integer
         ' Called when one of the settings is written (keeps the settings of a text part).
         Friend ReadOnly Zapsano As Action
-        Friend ReadOnly Seznam As List(Of ActionSetting)
 
         Friend Sub New(start As Integer, delka As Integer, zapsano As Action)
             Me.Start = start
             Me.Delka = delka
             Me.Zapsano = zapsano
-            Seznam = New List(Of ActionSetting) From {New ActionSetting(Me), New ActionSetting(Me)}
+            Seznam.AddRange({New ActionSetting(Me), New ActionSetting(Me)})
         End Sub
-
-        Default Public ReadOnly Property Item(Index As Integer) As ActionSetting
-            Get
-                Return Seznam(Index - 1)
-            End Get
-        End Property
     End Class
 
     Public Class ActionSetting

@@ -251,17 +251,11 @@ Namespace Microsoft.Office.Interop.PowerPoint
     End Class
 
     Partial Public Class Designs
-        Private ReadOnly seznam As New List(Of Design)
+        Inherits Polozky(Of Design)
 
         Friend Sub New(prezentace As Presentation)
-            seznam.Add(New Design(prezentace))
+            Seznam.Add(New Design(prezentace))
         End Sub
-
-        Default Public ReadOnly Property Item(Index As Integer) As Design
-            Get
-                Return seznam(Index - 1)
-            End Get
-        End Property
     End Class
 
     Partial Public Class Design
