@@ -79,8 +79,14 @@ Public Class ExcelTests
         ' The trainee's custom list (its first item is B18 of the active sheet) is dropped.
         excel.Aktualizuj(15, 16)
         Assert.Equal("", excel.KontrolaUkolu(15, 16))
+        ' Another list, whose first item B18 can't be compared with (text against a number), stays.
+        Dim list = Sesit().ActiveSheet, aplikace = Sesit().Application
+        list.Range("D1").Value = "Po"
+        list.Range("B18").Value = 5
+        aplikace.AddCustomList(list.Range("D1"))
+        excel.Aktualizuj(15, 16)
+        Assert.Equal(1, aplikace.CustomListCount)
 
-        Dim aplikace = Sesit().Application
         aplikace.AutoCorrect.AutoExpandListRange = False
         aplikace.DisplayFormulaBar = False
         excel.Aktualizuj(14, 1)
@@ -111,6 +117,39 @@ Public Class ExcelTests
         Assert.Equal("", excel.KontrolaUkolu(cislo, ukol))
         excel.ProvedUkol(cislo, ukol)
         Assert.Equal("Ano", excel.KontrolaUkolu(cislo, ukol))
+    End Sub
+
+    ' Task 13 copies C23's formula over C23:H28, and every cell of the block is checked.
+    <Fact>
+    Public Sub Kopie_vzorce_se_kontroluje_v_celem_bloku()
+        Otevri(9)
+        Dim podily = Sesit().Sheets("Podíly")
+        For Each sloupec In "CDEFGH"
+            For radek = 23 To 28
+                podily.Range(sloupec & radek).Formula = "=" & sloupec & (radek - 9) & "/" & sloupec & "$19"
+            Next
+        Next
+        Assert.Equal("Ano", excel.KontrolaUkolu(9, 13))
+        podily.Range("F25").Formula = "=F16/F$20"
+        Assert.Equal("", excel.KontrolaUkolu(9, 13))
+    End Sub
+
+    ' Task 7 centres the page both ways; task 8 shows page layout view (3), task 10 page break
+    ' preview (2).
+    <Fact>
+    Public Sub Lekce_12_vystredeni_a_zobrazeni()
+        Otevri(12)
+        excel.ProvedUkol(12, 7)
+        Assert.Equal("Ano", excel.KontrolaUkolu(12, 7))
+        Sesit().Sheets("Zaměstnanci").PageSetup.CenterVertically = False
+        Assert.Equal("", excel.KontrolaUkolu(12, 7))
+        excel.ProvedUkol(12, 8)
+        Assert.Equal(3, Sesit().Windows(1).View)
+        Assert.Equal("Ano", excel.KontrolaUkolu(12, 8))
+        Assert.Equal("", excel.KontrolaUkolu(12, 10))
+        excel.ProvedUkol(12, 10)
+        Assert.Equal(2, Sesit().Windows(1).View)
+        Assert.Equal("Ano", excel.KontrolaUkolu(12, 10))
     End Sub
 
     <Fact>

@@ -118,7 +118,8 @@ Public Class DefiniceExcel
         'Proměnné pro celou třídu
         Vyuka = _me
         'Kontroly jednotlivých lekcí, zda je možné je projít
-        CurrentCulture = System.Threading.Thread.CurrentThread.CurrentCulture
+        ' Saved only once, so a later lesson on the same instance does not save the en-US set below.
+        If CurrentCulture Is Nothing Then CurrentCulture = System.Threading.Thread.CurrentThread.CurrentCulture
         'Nastavení amerického datového formátu
         System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
 
@@ -323,6 +324,7 @@ Public Class DefiniceExcel
         'doplnění různých příprav pro ukázku
         Dim ContentArray As Object
         Dim index As Integer
+        Dim Shoda As Boolean
         ' Every failing step below is silently skipped, including calls on a released mujBook.
         On Error Resume Next
         mujBook.Application.DisplayStatusBar = True
@@ -341,8 +343,11 @@ Public Class DefiniceExcel
             ' Counts down so that deleting a list does not shift the indexes still to be visited.
             For index = mujBook.Application.CustomListCount To 1 Step -1
                 ContentArray = mujBook.Application.GetCustomListContents(index)
-                ' A custom list is deleted when its first entry equals B18 on the active sheet.
-                If ContentArray(1) = mujBook.ActiveSheet.Range("B18").Value Then
+                ' A custom list is deleted when its first entry equals B18 on the active sheet; a
+                ' comparison that fails leaves Shoda False, so the list stays.
+                Shoda = False
+                Shoda = ContentArray(1) = mujBook.ActiveSheet.Range("B18").Value
+                If Shoda Then
                     mujBook.Application.DeleteCustomList(index)
                 End If
             Next

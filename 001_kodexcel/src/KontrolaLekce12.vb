@@ -9,12 +9,12 @@ Module KontrolaLekce12
         Dim vysledek As String = ""
         Try
             Select Case CisloUkolu
-                Case 1, 8, 20
+                Case 1, 20
                     ' 2 is xlPageBreakPreview.
                     If mujbook.Windows(1).View = 2 Then vysledek = "Ano"
                 Case 2
                     If mujbook.Windows(1).View = 2 And mujbook.Sheets("Zaměstnanci").PageSetup.PrintArea = "$B$3:$O$200" Then vysledek = "Ano"
-                Case 3
+                Case 3, 8
                     ' 3 is xlPageLayoutView.
                     If mujbook.Windows(1).View = 3 Then vysledek = "Ano"
                 Case 4
@@ -28,12 +28,12 @@ Module KontrolaLekce12
                 Case 6
                     If mujbook.Sheets("Zaměstnanci").PageSetup.Zoom = 80 Then vysledek = "Ano"
                 Case 7
-                    If mujbook.Sheets("Zaměstnanci").PageSetup.CenterHorizontally = True Then vysledek = "Ano"
+                    If mujbook.Sheets("Zaměstnanci").PageSetup.CenterHorizontally = True And mujbook.Sheets("Zaměstnanci").PageSetup.CenterVertically = True Then vysledek = "Ano"
                 Case 9
                     ' A horizontal break lies above its Location cell, so only the row counts.
                     If mujbook.Sheets("Zaměstnanci").HPageBreaks(1).Location.Address.EndsWith("$54") And mujbook.Sheets("Zaměstnanci").HPageBreaks(2).Location.Address.EndsWith("$104") And mujbook.Sheets("Zaměstnanci").HPageBreaks(3).Location.Address.EndsWith("$154") Then vysledek = "Ano"
                 Case 10
-                    If mujbook.Windows(1).View = 3 And mujbook.Windows(1).Zoom = 80 Then vysledek = "Ano"
+                    If mujbook.Windows(1).View = 2 And mujbook.Windows(1).Zoom = 80 Then vysledek = "Ano"
                 Case 11
                     If mujbook.Sheets("Zaměstnanci").PageSetup.CenterHeader = "Přehled zaměstnanců" Then vysledek = "Ano"
                 Case 12

@@ -67,9 +67,9 @@ Module KontrolaLekce5
                         odpoved = "Ano"
                     End If
                 Case 12
-                    If _Funkce.Porovnej_formula(mujbook.Sheets("Prodej").Range("H31").formula, "=100%-H29-H30") Or ( _
-                        _Funkce.Porovnej_formula(mujbook.Sheets("Prodej").Range("H31").formula, "=100%-H30-H29") And _
-                        mujbook.Sheets("Prodej").Range("H31").numberformat = "0%") Then
+                    If (_Funkce.Porovnej_formula(mujbook.Sheets("Prodej").Range("H31").formula, "=100%-H29-H30") Or _
+                        _Funkce.Porovnej_formula(mujbook.Sheets("Prodej").Range("H31").formula, "=100%-H30-H29")) And _
+                        mujbook.Sheets("Prodej").Range("H31").numberformat = "0%" Then
                         odpoved = "Ano"
                     End If
                 Case 13

@@ -121,19 +121,19 @@ Module KontrolaLekce9
                     Vzorec = mujbook.Sheets("Podíly").Range("C23").formulaR1C1
                     ' Copies of one relative formula share the same R1C1 text. For example,
                     ' =C14/C$19 in C23 and =D15/D$19 in D24 both read =R[-9]C/R19C, so each cell
-                    ' is compared against C23. Column F is not part of this block.
+                    ' is compared against C23, over the whole filled block C23:H28.
                     If Porovnej_formula(mujbook.Sheets("Podíly").Range("C23").formula, "=C14/C$19") _
                         And mujbook.Sheets("Podíly").Range("C24").formulaR1C1 = Vzorec _
                         And mujbook.Sheets("Podíly").Range("C25").formulaR1C1 = Vzorec _
                         And mujbook.Sheets("Podíly").Range("C26").formulaR1C1 = Vzorec _
                         And mujbook.Sheets("Podíly").Range("C27").formulaR1C1 = Vzorec _
                         And mujbook.Sheets("Podíly").Range("C28").formulaR1C1 = Vzorec _
-                        And mujbook.Sheets("Podíly").Range("C23").formulaR1C1 = Vzorec _
-                        And mujbook.Sheets("Podíly").Range("C24").formulaR1C1 = Vzorec _
-                        And mujbook.Sheets("Podíly").Range("C25").formulaR1C1 = Vzorec _
-                        And mujbook.Sheets("Podíly").Range("C26").formulaR1C1 = Vzorec _
-                        And mujbook.Sheets("Podíly").Range("C27").formulaR1C1 = Vzorec _
-                        And mujbook.Sheets("Podíly").Range("C28").formulaR1C1 = Vzorec _
+                        And mujbook.Sheets("Podíly").Range("F23").formulaR1C1 = Vzorec _
+                        And mujbook.Sheets("Podíly").Range("F24").formulaR1C1 = Vzorec _
+                        And mujbook.Sheets("Podíly").Range("F25").formulaR1C1 = Vzorec _
+                        And mujbook.Sheets("Podíly").Range("F26").formulaR1C1 = Vzorec _
+                        And mujbook.Sheets("Podíly").Range("F27").formulaR1C1 = Vzorec _
+                        And mujbook.Sheets("Podíly").Range("F28").formulaR1C1 = Vzorec _
                         And mujbook.Sheets("Podíly").Range("D23").formulaR1C1 = Vzorec _
                         And mujbook.Sheets("Podíly").Range("D24").formulaR1C1 = Vzorec _
                         And mujbook.Sheets("Podíly").Range("D25").formulaR1C1 = Vzorec _

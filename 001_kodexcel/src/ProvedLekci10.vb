@@ -23,8 +23,11 @@ Module ProvedLekci10
                 Case 3
                     ' smažte list prosinec
                     mujbook.Application.DisplayAlerts = False
-                    mujbook.Sheets("prosinec").Delete()
-                    mujbook.Application.DisplayAlerts = True
+                    Try
+                        mujbook.Sheets("prosinec").Delete()
+                    Finally
+                        mujbook.Application.DisplayAlerts = True
+                    End Try
                     mujbook.Sheets("Celkem za čtvrtletí").select()
                 Case 4
                     ' zkopírování cele tabulky do listu duben

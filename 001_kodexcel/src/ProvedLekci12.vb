@@ -39,10 +39,11 @@ Module ProvedLekci12
 
                 'zarovnaní do prostred - obidva smery
                 mujbook.Sheets("Zaměstnanci").pagesetup.CenterHorizontally = True
+                mujbook.Sheets("Zaměstnanci").pagesetup.CenterVertically = True
 
             Case 8
                 'prepinanie do rozlozenia stranky
-                mujbook.Windows(1).view = 2
+                mujbook.Windows(1).view = 3
 
             Case 9
                 'pridanie ridenia stranky
@@ -54,7 +55,7 @@ Module ProvedLekci12
                     mujbook.Sheets("Zaměstnanci").Range("B154")
         Case 10
             'prepinanie do nahladu zalomenia strany
-            mujbook.Windows(1).View = 3
+            mujbook.Windows(1).View = 2
 
             'nastavenie velkosti - sjednotenie velkosti o aktualnu s nahladom a tlacou
             mujbook.Windows(1).Zoom = 80

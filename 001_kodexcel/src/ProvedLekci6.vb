@@ -90,10 +90,10 @@ Module ProvedLekci6
                 Case 13
                     'zde došlo k chybenému prepočtu, kdy stejný datovej formát nasčítával jak sekundy, minuty, hodiny, dny
                     'proto je nutné vždy buňky preformátovat do general, které zastaví automatický prepočet data a spustí čisty prepočet
-                    mujbook.Sheets("Kniha").Range("I3").numberformat = "General"
-                    ' The format is set before the formula, so I3 is already General when the
-                    ' subtraction is entered.
                     mujbook.Sheets("Kniha").Range("I3").Formula = "=H3-G3"
+                    ' The format is set after the formula, so the date format that Excel gives a
+                    ' General cell for a difference of dates is replaced.
+                    mujbook.Sheets("Kniha").Range("I3").numberformat = "General"
                     mujbook.Sheets("Kniha").Range("I4").select()
                 Case 14
                     'kopírování vzorce skrz function autofill, stejná situace jako u kopírování vzorce (viz vyše)

@@ -67,7 +67,7 @@ Module ProvedLekci9
                     mujbook.Sheets("Podíly").Range("C23").Formula = "=C14/C$19"
                     mujbook.Sheets("Podíly").Range("C23").AutoFill(Destination:=mujbook.Sheets("Podíly").Range("C23:C28"), Type:=0)
                     mujbook.Sheets("Podíly").Range("C23:C28").AutoFill(Destination:=mujbook.Sheets("Podíly").Range("C23:H28"), Type:=0)
-                    mujbook.Sheets("Podíly").Range("C23:C28").select()
+                    mujbook.Sheets("Podíly").Range("C23:H28").select()
                 Case 14
                     mujbook.Sheets("Podíly").Range("C32").numberformat = "0%"
                     mujbook.Sheets("Podíly").Range("C32").Formula = "=C14/$I14"

@@ -223,6 +223,7 @@ Namespace Microsoft.Office.Interop.Excel
         Public Property BottomMargin As Double = 54
         Public Property Zoom As Object = 100
         Public Property CenterHorizontally As Boolean
+        Public Property CenterVertically As Boolean
         Public Property CenterHeader As String = ""
         Public Property RightFooter As String = ""
         Public Property LeftFooter As String = ""
