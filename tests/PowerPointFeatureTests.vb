@@ -93,8 +93,10 @@ Public Class PowerPointFeatureTests
         Assert.Equal("", kod_powerpoint.KontrolaLekce11.Kontrola11(1, pres))
     End Sub
 
-    ' Lesson 11: transitions of single slides must leave the presentation's transitions mixed.
+    ' Lesson 11: transitions of single slides must leave the presentation's transitions mixed; task
+    ' 11 shows the slide in normal view.
     <Theory>
+    <InlineData(11)>
     <InlineData(12)>
     <InlineData(14)>
     <InlineData(16)>
@@ -135,18 +137,20 @@ Public Class PowerPointFeatureTests
         OverUkol(10, ukol, If(ukol > 9, 12, 1))
     End Sub
 
-    ' The link must lead where asked, and its shown text must lie within the given text.
+    ' The link must lead where asked, and its shown text must lie within the given text; the
+    ' links of the slide asked for are read.
     <Theory>
-    <InlineData("257,2", "Limonády", True)>
-    <InlineData("257,4", "Limonády", False)>
-    <InlineData("257,2", "Voda", False)>
-    Public Sub Odkaz_se_pozna_podle_cile_a_textu(cil As String, text As String, ok As Boolean)
-        Dim odkaz = pres.Slides(1).Shapes.AddTextbox(1, 0, 0, 10, 10).ActionSettings(1).Hyperlink
+    <InlineData("257,2", "Limonády", True, 1)>
+    <InlineData("257,4", "Limonády", False, 1)>
+    <InlineData("257,2", "Voda", False, 1)>
+    <InlineData("257,2", "Limonády", True, 2)>
+    Public Sub Odkaz_se_pozna_podle_cile_a_textu(cil As String, text As String, ok As Boolean, snimek As Integer)
+        Dim odkaz = pres.Slides(snimek).Shapes.AddTextbox(1, 0, 0, 10, 10).ActionSettings(1).Hyperlink
         odkaz.SubAddress = "257,2,Produkty"
         odkaz.Address = "http://www.firma.example/"
         odkaz.TextToDisplay = "Limonády"
-        Assert.Equal(ok, Funkce.OverHyperlinkSubAddress(pres, 1, cil, text))
-        Assert.Equal(text = "Limonády", Funkce.OverHyperlinkAddress(pres, 1, "firma.example", text))
+        Assert.Equal(ok, Funkce.OverHyperlinkSubAddress(pres, snimek, cil, text))
+        Assert.Equal(text = "Limonády", Funkce.OverHyperlinkAddress(pres, snimek, "firma.example", text))
     End Sub
 
     ' Lesson 9: the table of slide 4 (added by task 1, with the title and content boxes its layout
@@ -160,6 +164,21 @@ Public Class PowerPointFeatureTests
     <InlineData(19)>
     <InlineData(24)>
     Public Sub Lekce_9_tabulky(ukol As Integer)
+        Tabulky()
+        OverUkol(9, ukol, 2)
+    End Sub
+
+    ' Task 17 fails while any cell of the table wraps onto a second line.
+    <Fact>
+    Public Sub Lekce_9_zalomeni_v_kterekoli_bunce()
+        Tabulky()
+        kod_powerpoint.ProvedLekci9.Proved9(17, pres)
+        Assert.Equal("Ano", kod_powerpoint.KontrolaLekce9.Kontrola9(17, pres))
+        pres.Slides(3).Shapes(2).Table.Cell(2, 4).Shape.TextFrame.TextRange.Text = "Krabice" & vbCr & "po 6"
+        Assert.Equal("", kod_powerpoint.KontrolaLekce9.Kontrola9(17, pres))
+    End Sub
+
+    Private Sub Tabulky()
         For i = 1 To 3
             pres.Slides(i).Shapes.AddTextbox(1, 10, 10, 300, 40)
         Next
@@ -171,7 +190,6 @@ Public Class PowerPointFeatureTests
         kod_powerpoint.ProvedLekci9.Proved9(1, pres)
         pres.Slides(4).Shapes.AddTextbox(1, 50, 20, 600, 60)
         pres.Slides(4).Shapes.AddTextbox(1, 50, 120, 600, 300)
-        OverUkol(9, ukol, 2)
     End Sub
 
 End Class

@@ -130,6 +130,21 @@ Public Class PowerPointTests
         Assert.Equal("Ano", ppt.KontrolaUkolu(lekceCislo, druhy))
     End Sub
 
+    ' Lesson 6 task 15 keeps three of the connectors already there.
+    <Fact>
+    Public Sub Lekce_6_spojnice_navic_se_odstrani()
+        Assert.True(ppt.CreateApplication(lekce, 6, formular))
+        For predchozi = 1 To 14
+            ppt.ProvedUkol(6, predchozi)
+        Next
+        Dim pres = GetType(DefinicePowerPoint).GetField("Pres", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(ppt)
+        For i = 1 To 5
+            pres.Slides(1).Shapes.AddConnector(1, 0, 0, 10, 10)
+        Next
+        ppt.ProvedUkol(6, 15)
+        Assert.Equal("Ano", ppt.KontrolaUkolu(6, 15))
+    End Sub
+
     <Fact>
     Public Sub Nezadany_ukol_hlasi_chybu()
         Assert.True(ppt.CreateApplication(lekce, 1, formular))
@@ -172,6 +187,22 @@ Public Class PowerPointTests
         Assert.Equal(ponechano + 1, tvary.Count)
         Assert.Equal(obdelnik.Id, tvary(Funkce.NajdiObjektyAutoShape(pres, 1, 1, 1)(0)).Id)
         If ponechano > 0 Then Assert.Equal(prvni.Id, tvary(1).Id)
+    End Sub
+
+    ' The routines keep the first pocet shapes of their kind and delete the rest.
+    <Fact>
+    Public Sub UpravPocet_necha_pocet_tvaru_sveho_druhu()
+        Dim pres = Prezentace()
+        Dim tvary = pres.Slides(1).Shapes
+        For i = 1 To 3
+            tvary.AddShape(1, 0, 0, 10, 10)
+            tvary.AddPicture(Path.Combine(DefinicePowerPoint.service_path, "kojenecka.jpg"), 0, -1, 0, 0)
+            tvary.AddShape(1, 0, 0, 10, 10).Type = 7
+        Next
+        Assert.Equal(2, Funkce.UpravPocetObjektu(pres, 1, 2, 1))
+        Assert.Equal(1, Funkce.UpravPocetObrazku(pres, 1, 1))
+        Assert.Equal(1, Funkce.UpravPocetObjektuGraph(pres, 1, 1))
+        Assert.Equal(4, tvary.Count)
     End Sub
 
     <Fact>

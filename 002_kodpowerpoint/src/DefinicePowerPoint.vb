@@ -44,11 +44,12 @@ Public Class DefinicePowerPoint
 
         If function_result = 0 Then Throw New System.Exception("Could not get metric information")
 
-        ' sResult starts as one space so the call has a one-character buffer to fill; "0" there
-        ' means metric and "1" means U.S. units.
-        function_result = GetLocaleInfo(iLCID, LOCALE_IMEASURE, sResult, 1)
+        ' The buffer takes the length the first call gave, the value with its terminating null;
+        ' "0" first means metric and "1" means U.S. units.
+        sResult = Space(function_result)
+        function_result = GetLocaleInfo(iLCID, LOCALE_IMEASURE, sResult, function_result)
 
-        _IsMetric = sResult = "0"
+        _IsMetric = Left(sResult, 1) = "0"
     End Function
 
     Public Shared Sub CreateFolder_edu_learning()

@@ -41,9 +41,9 @@ Partial Module Funkce
             For i = 1 To mojepres.Slides(SlideIndex).Shapes.Count
                 If mojepres.Slides(SlideIndex).Shapes(i).Type = ObjectType Then
                     If l >= pocet Then
-                        ' The first match past pocet sets the boundary. Only matching shapes after
-                        ' this index are deleted.
-                        PocetOstatnichObjektu = i
+                        ' The boundary lies just before the first match past pocet, so that match
+                        ' and the matching shapes after it are deleted.
+                        PocetOstatnichObjektu = i - 1
                         Exit For
                     Else
                         l = l + 1
@@ -72,7 +72,7 @@ Partial Module Funkce
                 ' shape type. A renamed picture is skipped, and any shape named that way counts.
                 If mojepres.Slides(SlideIndex).Shapes(i).Name.tolower.indexof("picture") = 0 Then
                     If l >= pocet Then
-                        PocetOstatnichObjektu = i
+                        PocetOstatnichObjektu = i - 1
                         Exit For
                     Else
                         l = l + 1
@@ -101,7 +101,7 @@ Partial Module Funkce
                 If mojepres.Slides(SlideIndex).Shapes(i).Type = 7 Then
                     If mojepres.Slides(SlideIndex).Shapes(i).Type = 7 Then
                         If l >= pocet Then
-                            PocetOstatnichObjektu = i
+                            PocetOstatnichObjektu = i - 1
                             Exit For
                         Else
                             l = l + 1

@@ -17,7 +17,7 @@ Partial Module Funkce
                 ' (Type 1) whose Connector is msoTrue (-1).
                 If (mojepres.Slides(SlideIndex).Shapes(i)).Type = 1 And mojepres.Slides(SlideIndex).Shapes(i).connector = -1 AndAlso (mojepres.Slides(SlideIndex).Shapes(i)).ConnectorFormat.Type = ConnectorType Then
                     If smazano >= pocet Then
-                        Vysledek = i
+                        Vysledek = i - 1
                         Exit For
                     Else
                         smazano = smazano + 1

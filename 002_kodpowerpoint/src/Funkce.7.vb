@@ -7,7 +7,7 @@ Partial Module Funkce
     ''' </summary>
     Public Function OverHyperlinkAddress(ByVal mojepres As Object, ByVal slideindex As Integer, ByVal address As String, ByVal text As String) As Boolean
         Dim nalezeno As Boolean = False
-        For i As Integer = 1 To mojepres.Slides(1).Hyperlinks.count
+        For i As Integer = 1 To mojepres.Slides(slideindex).Hyperlinks.count
             Try
                 If mojepres.Slides(slideindex).Hyperlinks(i).Address.indexof(address) >= 0 And text.IndexOf(mojepres.Slides(slideindex).Hyperlinks(i).TextToDisplay) >= 0 Then
                     nalezeno = True

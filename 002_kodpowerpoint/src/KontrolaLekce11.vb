@@ -138,7 +138,7 @@ Module KontrolaLekce11
                 Case 10
                     If (mojepres.Slides(3).SlideShowTransition.EntryEffect = 1283) And (mojepres.Slides.Range.SlideShowTransition.EntryEffect = -2) Then Kontrola11 = "Ano"
                 Case 11
-                    If (mojepres.Windows(1).ViewType = 7) Then Kontrola11 = "Ano"
+                    If (mojepres.Windows(1).ViewType = 9) Then Kontrola11 = "Ano"
                 Case 12
                     ' The advance time must be exactly 12 after conversion; any other value fails.
                     If ((mojepres.Slides(3).SlideShowTransition.EntryEffect = 1283) And (mojepres.Slides.Range.SlideShowTransition.EntryEffect = -2)) And (mojepres.Slides(3).SlideShowTransition.AdvanceOnTime = True) And (Convert.ToDecimal(mojepres.Slides(3).SlideShowTransition.AdvanceTime) = 12) Then Kontrola11 = "Ano"

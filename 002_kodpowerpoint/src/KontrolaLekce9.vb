@@ -119,7 +119,7 @@ Module KontrolaLekce9
 
                         For i As Integer = 1 To .Rows.count
                             For j As Integer = 1 To .Columns.count
-                                If .Cell(1, 3).Shape.TextFrame.TextRange.Lines.Count > 1 Then stejna = False
+                                If .Cell(i, j).Shape.TextFrame.TextRange.Lines.Count > 1 Then stejna = False
                             Next
                         Next
                     End With

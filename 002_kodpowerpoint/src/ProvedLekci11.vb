@@ -228,7 +228,7 @@ Module ProvedLekci11
                 Case 11
                     'ukol: 205 
                     'Zobrazte snímek v režimu Normální ,zjistěte pod níčí konkrétní efekt byl přiřazen prvnímu snímku v ukolu 202.
-                    mojepres.Windows(1).ViewType = 7
+                    mojepres.Windows(1).ViewType = 9
                     prejdi_na_snimek(3, mojepres)
 
                     'náhled přechodu snímku

@@ -44,12 +44,11 @@ Module ProvedLekci6
                     'Najdi rozměr textu v kolečku a nastav šířku kolečku na 6 cm a výšku 2 cm.
                     Dim kolecka = NajdiObjektyAutoShape(mojepres, 1, 1, 1)
                     Dim myWidth As Integer = 0
-                    For i As Integer = 1 To mojepres.Slides(1).Shapes(1).TextFrame.TextRange.lines.count
-                        myWidth = myWidth + mojepres.Slides(1).Shapes(1).TextFrame.TextRange.lines(i).BoundWidth
+                    For i As Integer = 1 To mojepres.Slides(1).Shapes(kolecka(0)).TextFrame.TextRange.lines.count
+                        myWidth = myWidth + mojepres.Slides(1).Shapes(kolecka(0)).TextFrame.TextRange.lines(i).BoundWidth
                     Next
                     ' The width is the sum of the line widths plus 60 points of margin, so one
-                    ' 150-point line gives 210. The text measured is that of the first shape on
-                    ' the slide.
+                    ' 150-point line gives 210.
                     mojepres.Slides(1).Shapes(kolecka(0)).Width = myWidth + 60
                     mojepres.Slides(1).Shapes(kolecka(0)).height = 72
 

@@ -8,8 +8,9 @@ int GetLocaleInfoA(int Locale, int LCType, char *lpLCData, int cchData)
     if (LCType != LOCALE_IMEASURE) return 0;
     /* The value and its terminating null: a size of 0 asks for this length. */
     if (cchData == 0) return 2;
-    if (!lpLCData) return 0;
+    /* A buffer with no room for both fails, as in Windows. */
+    if (!lpLCData || cchData < 2) return 0;
     lpLCData[0] = Locale == LCID_EN_US ? '1' : '0';
-    if (cchData > 1) lpLCData[1] = 0;
+    lpLCData[1] = 0;
     return 2;
 }
