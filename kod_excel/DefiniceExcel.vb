@@ -69,7 +69,6 @@ Public Class DefiniceExcel
         Dim OneLooped As Boolean
         Dim ListOfWindow As New ArrayList
         Dim index As Long
-        Dim lOld As Long
         Dim i As Long
 
         WndCaption = "Microsoft Excel - edu-learning"
@@ -100,7 +99,6 @@ Public Class DefiniceExcel
                 If ListOfWindow.Item(i) <> "" Then
                     ' LastIndexOf is a substring test, so the bare base caption also matches
                     ' numbered titles such as "…edu-learning (1)".
-                    lOld = ListOfWindow.Item(i).LastIndexOf(DocCaption)
                     If ((ListOfWindow.Item(i).LastIndexOf(DocCaption)) >= 0) Then
                         OneLooped = True
                         index = index + 1

@@ -9,7 +9,7 @@ Module KontrolaLekce1
 
         Kontrola1 = ""
 
-        Dim vybrany_sloupec_a, vybrany_sloupec_b, vybrany_sloupec_c, vybrany_sloupec_d, vybrany_sloupec_e, vybrany_sloupec_f As Object
+        Dim vybrany_sloupec_a, vybrany_sloupec_b, vybrany_sloupec_c, vybrany_sloupec_d, vybrany_sloupec_e As Object
 
         Try
             Select Case CisloUkolu

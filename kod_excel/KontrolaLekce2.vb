@@ -18,7 +18,6 @@ Module KontrolaLekce2
 
         Dim l As Integer
         Dim a As Integer
-        Dim s As Integer
 
         Try
 

@@ -10,7 +10,6 @@ Module KontrolaLekce4
         Dim formulace As String
         Dim formulace2 As String
         Dim buňka As String
-        Dim u As Integer
         Try
             Select Case CisloUkolu
                 Case 1

@@ -7,7 +7,6 @@ Module KontrolaLekce7
     ''' </summary>
     Function Kontrola7(ByVal CisloUkolu As Integer, ByVal mujbook As Object) As String
         Dim vratka As String = "" ' pokud bude vše ok, funkce vrací prázdný řetězec
-        Dim cnt As Integer
         Try
 
             Select Case CisloUkolu

@@ -6,7 +6,6 @@ Module ProvedLekci17
         Dim vrch
         Dim sirka
         Dim vyska
-        Dim ua As Integer
         Try
             Select Case CisloUkolu
                 Case 1

@@ -1,8 +1,6 @@
 Module ProvedLekci5
     Public Sub Proved5(ByVal CisloUkolu As Integer, ByVal mujbook As Object)
         Try
-            Dim i As Integer
-
             Select Case CisloUkolu
                 Case 1
                     mujbook.Sheets("Prodej").Range("G5").NumberFormat = "#,##0 [$Kč-405];[Red]-#,##0 [$Kč-405]"
