@@ -165,10 +165,8 @@ Public Class DefiniceExcel
             ' Read-only, so lesson files on disk are never changed by the user's work.
             mujBook = App.Workbooks.Open(FileName, readonly:=True)
 
-            Dim WindowFoUnique As String
-            WindowFoUnique = CStr(App.Caption)
             'Jedinečný název okna v pracovním prostoru
-            AppHwnd = FindWindow("XLMAIN", WindowFoUnique)
+            AppHwnd = FindWindow("XLMAIN", CStr(App.Caption))
         Catch
             ' The form is brought forward first so the message box is not hidden behind other
             ' windows.
@@ -337,7 +335,6 @@ Public Class DefiniceExcel
         'Ošetření aktivit pro lekci 15
         If lekce = 15 Then
             'Vymazání uživatelského seznamu
-            ContentArray = mujBook.Application.GetCustomListContents(index)
             ' Counts down so that deleting a list does not shift the indexes still to be visited.
             For index = mujBook.Application.CustomListCount To 1 Step -1
                 ContentArray = mujBook.Application.GetCustomListContents(index)

@@ -7,7 +7,6 @@ Module KontrolaLekce5
     Public Function Kontrola5(ByVal CisloUkolu As Integer, ByVal mujbook As Object) As String
         ' Funkce pro kontrolu Lekce5
         Dim odpoved As String = ""
-        Dim pomstring As String
         Try
             Select Case CisloUkolu
                 Case 1
@@ -93,8 +92,7 @@ Module KontrolaLekce5
                     End If
                 Case 17
                     ' This builds the format 0" ks", which shows 5 as "5 ks".
-                    pomstring = 0 & """ ks"""
-                    If mujbook.Sheets("Prodej").Range("E5:E24").NumberFormat = pomstring Then
+                    If mujbook.Sheets("Prodej").Range("E5:E24").NumberFormat = 0 & """ ks""" Then
                         odpoved = "Ano"
                     End If
                 Case Else

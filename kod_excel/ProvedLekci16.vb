@@ -5,8 +5,6 @@ Module ProvedLekci16
     ''' </summary>
     Public Sub Proved16(ByVal CisloUkolu As Integer, ByVal mujbook As Object)
 
-        Dim a As Object
-
         Try
             Select Case CisloUkolu
 
@@ -20,8 +18,7 @@ Module ProvedLekci16
                     mujbook.sheets(1).Name = "Statistika"
                     ' Row 3 is the header row and columns B to Q are the fields; only data rows 4
                     ' to 200 are read, so at most 197 employees.
-                    a = mujbook.PivotCaches().Create(SourceType:=1, SourceData:="Zaměstnanci!R3C2:R200C17", Version:=3)
-                    a.CreatePivotTable( _
+                    mujbook.PivotCaches().Create(SourceType:=1, SourceData:="Zaměstnanci!R3C2:R200C17", Version:=3).CreatePivotTable( _
                     TableDestination:="Statistika!R3C1", _
                     TableName:="Kontingenční tabulka 1", _
                     DefaultVersion:=3)

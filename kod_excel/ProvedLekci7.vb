@@ -22,10 +22,9 @@ Module ProvedLekci7
                     ' Deleting first leaves the new icon set as the only rule, so
                     ' FormatConditions(1) below refers to it.
                     mujbook.Sheets("Finance").range("C4:H4").FormatConditions.Delete()
-                    Dim icC4 As Excel.IconSetCondition, icI4 As Excel.IconSet
+                    Dim icC4 As Excel.IconSetCondition
                     icC4 = mujbook.Sheets("Finance").range("C4:H4").FormatConditions.AddIconSetCondition()
-                    icI4 = mujbook.IconSets(1)
-                    icC4.IconSet = icI4
+                    icC4.IconSet = mujbook.IconSets(1)
                     ' nemusel bych to delat pres promenne a mohl bych to prepsat az na dve cary
                     Dim z As Object
                     z = mujbook.Sheets("Finance").range("C4:H4").FormatConditions(1)
