@@ -135,7 +135,7 @@ Module KontrolaLekce15
 
                 Case 17
                     Dim j As Integer
-                    Dim myarrayy As Object
+                    Dim myarray As Object
                     j = mujbook.Application.CustomListCount() ' pocet seznamu
 
                     ' A27 and H27 must stay empty, so the filled series occupies only B27:G27.
@@ -145,12 +145,12 @@ Module KontrolaLekce15
                         ' Lists are checked from last to first with no early exit, so any matching
                         ' list sets the result.
                         While 1 <= j
-                            myarrayy = mujbook.Application.GetCustomListContents(j)
-                            If myarrayy(1) = mujbook.Sheets("Prodej").Range("B18").Value Then
+                            myarray = mujbook.Application.GetCustomListContents(j)
+                            If myarray(1) = mujbook.Sheets("Prodej").Range("B18").Value Then
 
                                 Try
 
-                                    If mujbook.Sheets("Prodej").Range("B27").value = myarrayy(1) And mujbook.Sheets("Prodej").Range("C27").value = myarrayy(2) And mujbook.Sheets("Prodej").Range("D27").value = myarrayy(3) And mujbook.Sheets("Prodej").Range("E27").value = myarrayy(4) And mujbook.Sheets("Prodej").Range("F27").value = myarrayy(5) And mujbook.Sheets("Prodej").Range("G27").value = myarrayy(6) Then
+                                    If mujbook.Sheets("Prodej").Range("B27").value = myarray(1) And mujbook.Sheets("Prodej").Range("C27").value = myarray(2) And mujbook.Sheets("Prodej").Range("D27").value = myarray(3) And mujbook.Sheets("Prodej").Range("E27").value = myarray(4) And mujbook.Sheets("Prodej").Range("F27").value = myarray(5) And mujbook.Sheets("Prodej").Range("G27").value = myarray(6) Then
                                         vysledek_testu = "Ano"
                                     End If
                                 Catch
