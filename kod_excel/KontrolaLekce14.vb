@@ -7,7 +7,7 @@ Module KontrolaLekce14
     ''' </summary>
     Function Kontrola14(ByVal CisloUkolu As Integer, ByVal mujbook As Object) As String
         'Ověření jestli je vytvořena tabulka
-        Dim strx As String = ""
+        Dim vysledek As String = ""
         Try
 
 
@@ -19,19 +19,19 @@ Module KontrolaLekce14
                     ' The selection must match the address exactly; a larger or smaller selection
                     ' fails.
                     If mujbook.ActiveSheet.name = "Rozpočet" And mujbook.Windows(1).RangeSelection.Address = "$A$1:$G$6" Then
-                        strx = "Ano"
+                        vysledek = "Ano"
                     End If
                 Case 2
                     ' A positive result is used as a 1-based index into the sheet's ListObjects.
                     ' Task 10 passes only when the result is 0.
                     If GetListObjectIndex("$A$1:$G$6", "Rozpočet", mujbook) > 0 Then
-                        strx = "Ano"
+                        vysledek = "Ano"
                     End If
                 Case 3
                     ' This is an exact text match, so the table must still be named Tabulka1 and
                     ' the formula must use this structured reference.
                     If mujbook.Sheets("Rozpočet").Range("H2").Formula = "=SUM(Tabulka1[@[Leden]:[Červen]])" Then
-                        strx = "Ano"
+                        vysledek = "Ano"
                     End If
                 Case 4
                     Dim ListObjectIndex As Integer
@@ -40,7 +40,7 @@ Module KontrolaLekce14
                         ' range(row, col) is relative to the table. Row 1 is the header, rows 2 to
                         ' 6 are data and column 8 is H.
                         If mujbook.Sheets("Rozpočet").ListObjects(ListObjectIndex).range(1, 8).formula = "Celkem" And mujbook.Sheets("Rozpočet").ListObjects(ListObjectIndex).range(2, 8).formula = "=SUM(Tabulka1[@[Leden]:[Červen]])" And mujbook.Sheets("Rozpočet").ListObjects(ListObjectIndex).range(3, 8).formula = "=SUM(Tabulka1[@[Leden]:[Červen]])" And mujbook.Sheets("Rozpočet").ListObjects(ListObjectIndex).range(4, 8).formula = "=SUM(Tabulka1[@[Leden]:[Červen]])" And mujbook.Sheets("Rozpočet").ListObjects(ListObjectIndex).range(5, 8).formula = "=SUM(Tabulka1[@[Leden]:[Červen]])" And mujbook.Sheets("Rozpočet").ListObjects(ListObjectIndex).range(6, 8).formula = "=SUM(Tabulka1[@[Leden]:[Červen]])" Then
-                            strx = "Ano"
+                            vysledek = "Ano"
                         End If
                     End If
                 Case 5
@@ -48,7 +48,7 @@ Module KontrolaLekce14
                     ListObjectIndex = GetListObjectIndex("$A$1:$H$6", "Rozpočet", mujbook)
                     If ListObjectIndex > 0 Then
                         If mujbook.Sheets("Rozpočet").ListObjects(ListObjectIndex).ShowTableStyleFirstColumn = True And mujbook.Sheets("Rozpočet").ListObjects(ListObjectIndex).ShowTableStyleLastColumn = True Then
-                            strx = "Ano"
+                            vysledek = "Ano"
                         End If
                     End If
                 Case 6
@@ -58,7 +58,7 @@ Module KontrolaLekce14
                     ' student's width already equals it.
                     mujbook.Sheets("Rozpočet").Columns("H").EntireColumn.AutoFit()
                     If mujbook.Sheets("Rozpočet").Columns("H").ColumnWidth = workwidth Then
-                        strx = "Ano"
+                        vysledek = "Ano"
                     End If
                     ' Puts the student's width back so that checking does not complete the task
                     ' for them.
@@ -71,39 +71,39 @@ Module KontrolaLekce14
                     ListObjectIndex = GetListObjectIndex("$A$1:$H$7", "Rozpočet", mujbook)
                     If ListObjectIndex > 0 Then
                         If mujbook.Sheets("Rozpočet").ListObjects(ListObjectIndex).ShowTotals = True Then
-                            strx = "Ano"
+                            vysledek = "Ano"
                         End If
                     End If
                 Case 8
                     If mujbook.Sheets("Rozpočet").Range("B2:G2").Interior.ColorIndex = 3 Then
-                        strx = "Ano"
+                        vysledek = "Ano"
                     End If
                 Case 9
                     ' -4142 is xlNone, meaning the fill has been removed.
                     If mujbook.Sheets("Rozpočet").Range("B2:G2").Interior.Pattern = -4142 Then
-                        strx = "Ano"
+                        vysledek = "Ano"
                     End If
 
                 Case 10
                     ' Passes when no table spans A1:H7, meaning the table was converted back to a
                     ' range.
                     If GetListObjectIndex("$A$1:$H$7", "Rozpočet", mujbook) = 0 Then
-                        strx = "Ano"
+                        vysledek = "Ano"
                     End If
                 Case 11
                     If mujbook.ActiveSheet.name = "Personal" And mujbook.Windows(1).RangeSelection.Address = "$A$1:$I$115" Then
-                        strx = "Ano"
+                        vysledek = "Ano"
                     End If
                 Case 12
                     If GetListObjectIndex("$A$1:$I$115", "Personal", mujbook) > 0 Then
-                        strx = "Ano"
+                        vysledek = "Ano"
                     End If
                 Case 13
                     Dim ListObjectIndex As Integer
                     ListObjectIndex = GetListObjectIndex("$A$1:$I$115", "Personal", mujbook)
                     If ListObjectIndex > 0 Then
                         If mujbook.Sheets("Personal").ListObjects(ListObjectIndex).Name = "Zaměstnanci" Then
-                            strx = "Ano"
+                            vysledek = "Ano"
                         End If
                     End If
                 Case 14
@@ -111,7 +111,7 @@ Module KontrolaLekce14
                     ListObjectIndex = GetListObjectIndex("$A$1:$I$115", "Personal", mujbook)
                     If ListObjectIndex > 0 Then
                         If mujbook.Sheets("Personal").ListObjects(ListObjectIndex).TableStyle.Name = "TableStyleLight2" Then
-                            strx = "Ano"
+                            vysledek = "Ano"
                         End If
                     End If
                 Case 15
@@ -120,7 +120,7 @@ Module KontrolaLekce14
                     ListObjectIndex = GetListObjectIndex("$A$1:$J$115", "Personal", mujbook)
                     If ListObjectIndex > 0 Then
                         If mujbook.Sheets("Personal").ListObjects(ListObjectIndex).ListColumns(3).name = "Jméno" And mujbook.Sheets("Personal").ListObjects(ListObjectIndex).ListColumns(4).name = "Email" And mujbook.Sheets("Personal").ListObjects(ListObjectIndex).ListColumns(5).name = "Funkce" Then
-                            strx = "Ano"
+                            vysledek = "Ano"
                         End If
                     End If
                 Case 16
@@ -128,7 +128,7 @@ Module KontrolaLekce14
                     ListObjectIndex = GetListObjectIndex("$A$1:$I$115", "Personal", mujbook)
                     If ListObjectIndex > 0 Then
                         If mujbook.Sheets("Personal").ListObjects(ListObjectIndex).ListColumns(6).name = "Oddělení" And mujbook.Sheets("Personal").ListObjects(ListObjectIndex).ListColumns(7).name = "Plat" Then
-                            strx = "Ano"
+                            vysledek = "Ano"
                         End If
                     End If
                 Case 17
@@ -139,7 +139,7 @@ Module KontrolaLekce14
                         ' by values, and the key must be all of column B including the header.
                         If mujbook.Sheets("Personal").ListObjects(ListObjectIndex).Sort.SortFields.count = 1 Then
                             If mujbook.Sheets("Personal").ListObjects(ListObjectIndex).Sort.SortFields(1).order = 1 And mujbook.Sheets("Personal").ListObjects(ListObjectIndex).Sort.SortFields(1).SortOn = 0 And mujbook.Sheets("Personal").ListObjects(ListObjectIndex).Sort.SortFields(1).key.address.ToString = "$B$1:$B$115" Then
-                                strx = "Ano"
+                                vysledek = "Ano"
                             End If
                         End If
                     End If
@@ -149,7 +149,7 @@ Module KontrolaLekce14
                     ListObjectIndex = GetListObjectIndex("$A$1:$I$116", "Personal", mujbook)
                     If ListObjectIndex > 0 Then
                         If mujbook.Sheets("Personal").ListObjects(ListObjectIndex).ShowTotals = True Then
-                            strx = "Ano"
+                            vysledek = "Ano"
                         End If
                     End If
 
@@ -160,7 +160,7 @@ Module KontrolaLekce14
 
                         ' TotalsCalculation 2 is average.
                         If mujbook.Sheets("Personal").ListObjects(ListObjectIndex).ListColumns("Plat").TotalsCalculation = 2 Then
-                            strx = "Ano"
+                            vysledek = "Ano"
                         End If
 
                     End If
@@ -170,7 +170,7 @@ Module KontrolaLekce14
                     If ListObjectIndex > 0 Then
                         ' 5 is minimum, giving the earliest birth date.
                         If mujbook.Sheets("Personal").ListObjects(ListObjectIndex).ListColumns("Datum narození").TotalsCalculation = 5 Then
-                            strx = "Ano"
+                            vysledek = "Ano"
                         End If
 
                     End If
@@ -180,7 +180,7 @@ Module KontrolaLekce14
                     If ListObjectIndex > 0 Then
                         ' 3 is count.
                         If mujbook.Sheets("Personal").ListObjects(ListObjectIndex).ListColumns("Příjmení").TotalsCalculation = 3 Then
-                            strx = "Ano"
+                            vysledek = "Ano"
                         End If
 
                     End If
@@ -193,20 +193,20 @@ Module KontrolaLekce14
                         If mujbook.Sheets("Personal").ListObjects(ListObjectIndex).AutoFilter.Filters(1).on = False And mujbook.Sheets("Personal").ListObjects(ListObjectIndex).AutoFilter.Filters(2).on = False And mujbook.Sheets("Personal").ListObjects(ListObjectIndex).AutoFilter.Filters(3).on = False And mujbook.Sheets("Personal").ListObjects(ListObjectIndex).AutoFilter.Filters(4).on = False And mujbook.Sheets("Personal").ListObjects(ListObjectIndex).AutoFilter.Filters(5).on = False And mujbook.Sheets("Personal").ListObjects(ListObjectIndex).AutoFilter.Filters(6).on = True And mujbook.Sheets("Personal").ListObjects(ListObjectIndex).AutoFilter.Filters(7).on = False And mujbook.Sheets("Personal").ListObjects(ListObjectIndex).AutoFilter.Filters(8).on = False And mujbook.Sheets("Personal").ListObjects(ListObjectIndex).AutoFilter.Filters(9).on = False Then
                             ' The filter must have a single criterion selecting exactly Prodej.
                             If mujbook.Sheets("Personal").ListObjects(ListObjectIndex).AutoFilter.Filters(6).count = 1 And mujbook.Sheets("Personal").ListObjects(ListObjectIndex).AutoFilter.Filters(6).criteria1 = "=Prodej" Then
-                                strx = "Ano"
+                                vysledek = "Ano"
                             End If
                         End If
                     End If
                 Case 23 'Vytvoření tabky v Excelu nevyžaduje dalši kontrolu 
-                    strx = "Ano"
+                    vysledek = "Ano"
 
 
                 Case Else
-                    strx = DefiniceExcel.chyba
+                    vysledek = DefiniceExcel.chyba
             End Select
         Catch
         End Try
-        Return strx
+        Return vysledek
     End Function
 
    
