@@ -59,12 +59,12 @@ Module KontrolaLekce2
                 If mujbook.Sheets("Produkty").Range("B4").font.bold = True Then Kontrola2 = "Ano" : Exit Try
 
             Case 11
-                If _Funkce.ohraniceni_ok(mujbook.Sheets("Produkty"), "B4", XlLineStyle.xlContinuous, 2) Then Kontrola2 = "Ano" : Exit Try
+                If _Funkce.ohraniceni_ok(mujbook.Sheets("Produkty"), "B4", XlLineStyle.xlContinuous, XlBorderWeight.xlThin) Then Kontrola2 = "Ano" : Exit Try
 
             Case 12
                 ' Combines the checks of tasks 8, 9 and 11, and requires C4:H4 to match the format
                 ' of B4.
-                If mujbook.Sheets("Produkty").Range("B4").Interior.ThemeColor = XlThemeColor.xlThemeColorAccent1 And mujbook.Sheets("Produkty").Range("B4").Font.ThemeColor = XlThemeColor.xlThemeColorDark1 And _Funkce.ohraniceni_ok(mujbook.Sheets("Produkty"), "B4", XlLineStyle.xlContinuous, 2) And _Funkce.porovnani_formatu(mujbook.Sheets("Produkty"), "B4", "C4:H4") Then Kontrola2 = "Ano" : Exit Try
+                If mujbook.Sheets("Produkty").Range("B4").Interior.ThemeColor = XlThemeColor.xlThemeColorAccent1 And mujbook.Sheets("Produkty").Range("B4").Font.ThemeColor = XlThemeColor.xlThemeColorDark1 And _Funkce.ohraniceni_ok(mujbook.Sheets("Produkty"), "B4", XlLineStyle.xlContinuous, XlBorderWeight.xlThin) And _Funkce.porovnani_formatu(mujbook.Sheets("Produkty"), "B4", "C4:H4") Then Kontrola2 = "Ano" : Exit Try
 
             Case 13
                 ' Widths are saved first because AutoFit changes the student's sheet. If AutoFit
@@ -115,7 +115,7 @@ Module KontrolaLekce2
             Case 15
                 ' Only four corners and one inner cell are sampled, not every cell. A weight of 2
                 ' is xlThin.
-                If _Funkce.ohraniceni_ok(mujbook.Sheets("Produkty"), "B5", XlLineStyle.xlContinuous, 2) And _Funkce.ohraniceni_ok(mujbook.Sheets("Produkty"), "H5", XlLineStyle.xlContinuous, 2) And _Funkce.ohraniceni_ok(mujbook.Sheets("Produkty"), "B25", XlLineStyle.xlContinuous, 2) And _Funkce.ohraniceni_ok(mujbook.Sheets("Produkty"), "H25", XlLineStyle.xlContinuous, 2) And _Funkce.ohraniceni_ok(mujbook.Sheets("Produkty"), "D12", XlLineStyle.xlContinuous, 2) Then Kontrola2 = "Ano"
+                If _Funkce.ohraniceni_ok(mujbook.Sheets("Produkty"), "B5", XlLineStyle.xlContinuous, XlBorderWeight.xlThin) And _Funkce.ohraniceni_ok(mujbook.Sheets("Produkty"), "H5", XlLineStyle.xlContinuous, XlBorderWeight.xlThin) And _Funkce.ohraniceni_ok(mujbook.Sheets("Produkty"), "B25", XlLineStyle.xlContinuous, XlBorderWeight.xlThin) And _Funkce.ohraniceni_ok(mujbook.Sheets("Produkty"), "H25", XlLineStyle.xlContinuous, XlBorderWeight.xlThin) And _Funkce.ohraniceni_ok(mujbook.Sheets("Produkty"), "D12", XlLineStyle.xlContinuous, XlBorderWeight.xlThin) Then Kontrola2 = "Ano"
 
             Case 16
                 If mujbook.ActiveSheet.name = "Produkty" And mujbook.Windows(1).RangeSelection.Address = "$B$4:$H$25" Then Kontrola2 = "Ano" : Exit Try

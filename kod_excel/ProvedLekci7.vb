@@ -151,7 +151,7 @@ Module ProvedLekci7
                     x.Type = 1
                     Dim y As Object
                     y = mujbook.Sheets("Finance").range("C15:H18").FormatConditions(1).ColorScaleCriteria(1).FormatColor
-                    y.ThemeColor = 1
+                    y.ThemeColor = Excel.XlThemeColor.xlThemeColorDark1
                     y.TintAndShade = 0
                     y = Nothing
                     Dim z As Object
@@ -159,7 +159,7 @@ Module ProvedLekci7
                     z.Type = 2
                     Dim c As Object
                     c = mujbook.Sheets("Finance").range("C15:H18").FormatConditions(1).ColorScaleCriteria(2).FormatColor
-                    c.ThemeColor = 5
+                    c.ThemeColor = Excel.XlThemeColor.xlThemeColorAccent1
                     c.TintAndShade = 0
                     c = Nothing
                     mujbook.Sheets("Finance").range("C15:H18").select()
