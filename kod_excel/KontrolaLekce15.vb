@@ -1,8 +1,6 @@
 #Region "Imports"
 
 Imports Microsoft.Office.Interop
-Imports Microsoft.Office.Interop.Word
-Imports Microsoft.Office.Core
 
 #End Region
 
