@@ -67,7 +67,7 @@ Module KontrolaLekce10
                         vysledek = "Ano"
                     End If
                 Case 10
-                    If _Funkce.porovnani_formatu((mujbook.Sheets("leden")), "A1", "D9") And _Funkce.porovnani_formatu((mujbook.Sheets("únor")), "A1", "D9") And _Funkce.porovnani_formatu((mujbook.Sheets("březen")), "A1", "D9") And mujbook.Windows(1).SelectedSheets.count = 3 Then
+                    If _Funkce.porovnani_formatu(mujbook.Sheets("leden"), "A1", "D9") And _Funkce.porovnani_formatu(mujbook.Sheets("únor"), "A1", "D9") And _Funkce.porovnani_formatu(mujbook.Sheets("březen"), "A1", "D9") And mujbook.Windows(1).SelectedSheets.count = 3 Then
                         vysledek = "Ano"
                     End If
                 Case 11
