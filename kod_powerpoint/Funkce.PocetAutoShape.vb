@@ -7,7 +7,7 @@ Partial Module Funkce
     
     ' Ponechá ve SlideMaster jen zadaný počet objektů daného typu, přebývající objekty odstraní.
     ' Funkce vrací počet ponechaných objektů daného typu.
-    Public Function UpravPocetObjektuInSildeMaster(ByVal mojepres As Object, ByVal pocet As Integer, ByVal ObjectType As Integer) As Integer
+    Public Function UpravPocetObjektuInSlideMaster(ByVal mojepres As Object, ByVal pocet As Integer, ByVal ObjectType As Integer) As Integer
         Dim rozdil As Integer = 0
         Dim _i As Integer, _j As Integer
         Dim _pocet As Integer

@@ -170,11 +170,11 @@ Module ProvedLekci7
                     Select Case NajdiObjektyInSlideMaster(mojepres, 13).count
                         Case 0
                             ' With exactly one matching object nothing is added, so the logo is
-                            ' not duplicated. With more than one, UpravPocetObjektuInSildeMaster
+                            ' not duplicated. With more than one, UpravPocetObjektuInSlideMaster
                             ' runs before a single picture is added.
                             mojepres.Designs(1).SlideMaster.Shapes.AddPicture(FileName:=documents_path + "\logo_pozadi.gif", LinkToFile:=0, SaveWithDocument:=-1, Left:=260, Top:=170)
                         Case Is > 1
-                            Call UpravPocetObjektuInSildeMaster(mojepres, 0, 13)
+                            Call UpravPocetObjektuInSlideMaster(mojepres, 0, 13)
                             mojepres.Designs(1).SlideMaster.Shapes.AddPicture(FileName:=documents_path + "\logo_pozadi.gif", LinkToFile:=0, SaveWithDocument:=-1, Left:=260, Top:=170)
                     End Select
 

@@ -220,7 +220,7 @@ Public Class PowerPointTests
         master.AddTextbox(1, 0, 0, 10, 10)
         master.AddPicture(obrazek, 0, -1, 0, 0)
         Assert.Equal(New ArrayList From {1, 3}, Funkce.NajdiObjektyInSlideMaster(pres, 13))
-        Assert.Equal(0, Funkce.UpravPocetObjektuInSildeMaster(pres, 0, 13))
+        Assert.Equal(0, Funkce.UpravPocetObjektuInSlideMaster(pres, 0, 13))
         Assert.Equal(1, master.Count)
     End Sub
 
