@@ -1,5 +1,3 @@
-Imports Microsoft.Office.Interop.PowerPoint
-
 Module ProvedLekci4
     ''' <summary>
     ''' Each case rebuilds the state the learner should have after task CisloUkolu. The guards check
@@ -48,7 +46,7 @@ Module ProvedLekci4
                         mojepres.Slides.Add(Index:=3, Layout:=16)
                         ' The layout is looked up by its name "Produkt 1" in the first design's
                         ' master.
-                        CType(mojepres.slides, Slides)(3).CustomLayout = CType(mojepres.Designs(1).SlideMaster.CustomLayouts.Item(GetCustomLayoutIndex(mojepres, "Produkt 1")), CustomLayout)
+                        mojepres.slides(3).CustomLayout = mojepres.Designs(1).SlideMaster.CustomLayouts.Item(GetCustomLayoutIndex(mojepres, "Produkt 1"))
 
                     End If
 
@@ -85,7 +83,7 @@ Module ProvedLekci4
                     If mojepres.slides.count = 3 Then
 
                         mojepres.Slides.Add(Index:=4, Layout:=16)
-                        CType(mojepres.slides, Slides)(4).CustomLayout = CType(mojepres.Designs(1).SlideMaster.CustomLayouts.Item(GetCustomLayoutIndex(mojepres, "Produkt 1")), CustomLayout)
+                        mojepres.slides(4).CustomLayout = mojepres.Designs(1).SlideMaster.CustomLayouts.Item(GetCustomLayoutIndex(mojepres, "Produkt 1"))
 
                     End If
 
@@ -112,7 +110,7 @@ Module ProvedLekci4
 
                         mojepres.Slides(4).Shapes(2).TextFrame.TextRange.InsertAfter(Chr(13) & "Sodová" & Chr(13) & "Okysličená" & Chr(13) & "Kojenecká")
                     End If
-                    For i As Object = 4 To 6 Step 1
+                    For i As Integer = 4 To 6
                         mojepres.Slides(4).Shapes(2).TextFrame.TextRange.paragraphs(i).IndentLevel = 2
                     Next
                     SetOutlineTab(mojepres)
@@ -124,7 +122,7 @@ Module ProvedLekci4
 
                         mojepres.Slides(4).Shapes(2).TextFrame.TextRange.InsertAfter(Chr(13) & "Energetické nápoje" & Chr(13) & "Cola")
                     End If
-                    For i As Object = 7 To 8 Step 1
+                    For i As Integer = 7 To 8
                         mojepres.Slides(4).Shapes(2).TextFrame.TextRange.paragraphs(i).IndentLevel = 1
                     Next i
                     SetOutlineTab(mojepres)
@@ -143,7 +141,7 @@ Module ProvedLekci4
                         mojepres.Slides(4).Shapes(2).TextFrame.TextRange.paragraphs(7, 2).Cut()
                         mojepres.Slides(4).Shapes(3).TextFrame.TextRange.Paste()
                     End If
-                    For i As Object = 1 To 2 Step 1
+                    For i As Integer = 1 To 2
                         mojepres.Slides(4).Shapes(3).TextFrame.TextRange.paragraphs(i).IndentLevel = 1
                     Next
                     SetOutlineTab(mojepres)
@@ -220,7 +218,7 @@ Module ProvedLekci4
 
                     ' Uses a fixed layout position, so it depends on the layout order of the
                     ' master.
-                    CType(mojepres.slides(4), Slide).CustomLayout = CType(mojepres.Designs(1).SlideMaster.CustomLayouts.Item(18), CustomLayout)
+                    mojepres.slides(4).CustomLayout = mojepres.Designs(1).SlideMaster.CustomLayouts.Item(18)
 
                     SetOutlineTab(mojepres)
                     prejdi_na_snimek(4, mojepres)

@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports Microsoft.Office.Interop
 Module ProvedLekci8
 
 
@@ -9,10 +8,6 @@ Module ProvedLekci8
     ''' each step's indexes assume the earlier steps ran in order.
     ''' </summary>
     Public Sub Proved8(ByVal CisloUkolu As Integer, ByVal mojepres As Object)
-        Dim MojeSlide As PowerPoint.Slide
-        Dim MojeSlides As PowerPoint.Slides
-        Dim MojeSlide2 As PowerPoint.Slide
-
         Try
             Dim obj As Object
 
@@ -49,8 +44,7 @@ Module ProvedLekci8
                     mojepres.Windows(1).View.GotoSlide(2)
 
                 Case 6
-                    MojeSlide = mojepres.slides(2)
-                    MojeSlide.CustomLayout = _
+                    mojepres.slides(2).CustomLayout = _
                                 mojepres.Designs(1).SlideMaster.CustomLayouts.Item(4)
                     mojepres.Windows(1).View.GotoSlide(2)
 
@@ -101,10 +95,9 @@ Module ProvedLekci8
                     mojepres.Windows(1).View.GotoSlide(1)
 
                 Case 14
-                    MojeSlides = mojepres.slides
-                    MojeSlides(1).CustomLayout = _
+                    mojepres.slides(1).CustomLayout = _
                                 mojepres.Designs(1).SlideMaster.CustomLayouts.Item(4)
-                    MojeSlides(4).CustomLayout = _
+                    mojepres.slides(4).CustomLayout = _
                                 mojepres.Designs(1).SlideMaster.CustomLayouts.Item(4)
                     mojepres.Windows(1).View.GotoSlide(4)
 
@@ -167,8 +160,7 @@ Module ProvedLekci8
                     mojepres.Windows(1).View.GotoSlide(3)
 
                 Case 23
-                    MojeSlide2 = mojepres.slides(3)
-                    MojeSlide2.CustomLayout = _
+                    mojepres.slides(3).CustomLayout = _
                                 mojepres.Designs(1).SlideMaster.CustomLayouts.Item(5)
                     mojepres.Windows(1).View.GotoSlide(3)
 

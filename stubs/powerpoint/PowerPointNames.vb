@@ -39,7 +39,4 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Public Property CustomLayout As CustomLayout
     End Class
 
-    Partial Public Class CustomLayout
-    End Class
-
 End Namespace
