@@ -255,7 +255,7 @@ Module Konstanty
     Public Const msoAnimEffectZoom As Integer = 23
     Public Const msoAnimEffectWipe As Integer = 22
     Public Const msoAnimEffectPathBounceRight As Integer = 139
-    Public Const msoAnimEffectPinwhee As Integer = 33
+    Public Const msoAnimEffectPinwheel As Integer = 33
     Public Const msoAnimEffectFade As Integer = 10
     Public Const msoAnimEffectGrowAndTurn As Integer = 31
     Public Const msoAnimEffectPathTurnDown As Integer = 135
