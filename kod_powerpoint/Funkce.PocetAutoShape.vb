@@ -36,13 +36,10 @@ Partial Module Funkce
             End While
         End If
         
-        Dim _pocet_shapes As Integer
-        _pocet_shapes = mojepres.SlideMaster.Shapes.Count
-
         ' Going from the last shape down keeps the indexes of shapes not yet visited valid after
         ' each delete. If fewer than pocet shapes match, rozdil equals the count and nothing is
         ' deleted.
-        For _i = _pocet_shapes To rozdil + 1 Step -1
+        For _i = mojepres.SlideMaster.Shapes.Count To rozdil + 1 Step -1
             If mojepres.SlideMaster.Shapes(_i).Type = ObjectType Then
                 mojepres.SlideMaster.Shapes(_i).delete
             End If
@@ -84,12 +81,9 @@ Partial Module Funkce
         End If
 
 
-        Dim _pocet_shapes As Integer
-        _pocet_shapes = mojepres.Slides(SlideIndex).Shapes.Count
-
         ' Only matches placed after position rozdil are deleted, in the same way as for the slide
         ' master.
-        For _i = _pocet_shapes To rozdil + 1 Step -1
+        For _i = mojepres.Slides(SlideIndex).Shapes.Count To rozdil + 1 Step -1
             If ((mojepres.Slides(SlideIndex).Shapes(_i).Type = ObjectType) And _
             (mojepres.Slides(SlideIndex).Shapes(_i).AutoShapeType = AutoShapeType)) Then
                 mojepres.Slides(SlideIndex).Shapes(_i).delete
@@ -128,10 +122,7 @@ Partial Module Funkce
             End While
         End If
 
-        Dim _pocet_shapes As Integer
-        _pocet_shapes = mojepres.Designs(1).SlideMaster.Shapes.Count
-
-        For _i = _pocet_shapes To rozdil + 1 Step -1
+        For _i = mojepres.Designs(1).SlideMaster.Shapes.Count To rozdil + 1 Step -1
             If ((mojepres.Designs(1).SlideMaster.Shapes(_i).Type = ObjectType) And _
             (mojepres.Designs(1).SlideMaster.Shapes(_i).AutoShapeType = AutoShapeType)) Then
                 mojepres.Designs(1).SlideMaster.Shapes(_i).delete

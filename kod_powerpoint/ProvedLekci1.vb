@@ -1,6 +1,5 @@
 Module ProvedLekci1
 	Sub Proved1(ByVal CisloUkolu As Integer,ByVal mojepres As Object)
-		Dim Probehl As Boolean = false
 		' Any exception ends the current task silently, so callers get no signal that a step
 		' failed.
 		Try

@@ -54,20 +54,16 @@ Module ProvedLekci10
                         mojepres.TitleMaster.ColorScheme.Colors(7).RGB = RGB(0, 176, 240)
                     End If
                     mojepres.Designs(1).SlideMaster.ColorScheme.Colors(7).RGB = RGB(0, 176, 240)
-                    Dim barva As Object
-                    barva = mojepres.Designs(1).SlideMaster.ColorScheme
                     ' Adds a copy of the changed slide master scheme to the presentation's
                     ' standard colour schemes.
-                    mojepres.ColorSchemes.Add(barva)
+                    mojepres.ColorSchemes.Add(mojepres.Designs(1).SlideMaster.ColorScheme)
                 Case 7
                     'Vytvoření paletty barev pro titulní snímek a zvolení při spuštění 8. barvy
                     If mojepres.HasTitleMaster Then
                         mojepres.TitleMaster.ColorScheme.Colors(8).RGB = RGB(0, 32, 96)
                     End If
                     mojepres.Designs(1).SlideMaster.ColorScheme.Colors(8).RGB = RGB(0, 32, 96)
-                    Dim barva As Object
-                    barva = mojepres.Designs(1).SlideMaster.ColorScheme
-                    mojepres.ColorSchemes.Add(barva)
+                    mojepres.ColorSchemes.Add(mojepres.Designs(1).SlideMaster.ColorScheme)
                 Case 8
                     'Vložení vícenásobného odkazu (více Falos) když je text  = "Sodovkárny a.s.", odkaz na zadanou stránku
                     Dim getShapes As Object

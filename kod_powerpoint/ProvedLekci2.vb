@@ -87,9 +87,7 @@ Module ProvedLekci2
 
                 Case 9
 
-                    Dim JeSpustena As Boolean = zjisti_zda_bezi_prezentace(mojepres)
-
-                    If (JeSpustena) Then
+                    If zjisti_zda_bezi_prezentace(mojepres) Then
 
                         ' Leaves the running slideshow before jumping to the next slide.
                         mojepres.SlideShowWindow.View.Exit()
@@ -204,9 +202,7 @@ Module ProvedLekci2
 
                 Case 19
 
-                    Dim JeSpustena As Boolean = zjisti_zda_bezi_prezentace(mojepres)
-
-                    If (JeSpustena) Then
+                    If zjisti_zda_bezi_prezentace(mojepres) Then
 
                         mojepres.SlideShowWindow.View.Exit()
 
@@ -281,11 +277,9 @@ Module ProvedLekci2
 
                 Case 25
 
-                    Dim JeSpustena As Boolean = zjisti_zda_bezi_prezentace(mojepres)
-
                     ' Starts the show only when none is running, so a repeated step does not open
                     ' a second show.
-                    If (JeSpustena) = False Then
+                    If zjisti_zda_bezi_prezentace(mojepres) = False Then
 
                         mojepres.SlideShowSettings.Run()
 

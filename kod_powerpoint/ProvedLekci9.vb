@@ -204,10 +204,7 @@ Public Sub Proved9(ByVal CisloUkolu As Integer, ByVal mojepres As Object)
                 ' Nastavení přechodu on click
                 ' Vše deaktivovat
                 Funkce.OdstranVsechnyAnimace(mojepres, 3)
-                Dim effect As [Object]
-                effect = mojepres.Slides(3).TimeLine.MainSequence.AddEffect(mojepres.Slides(3).Shapes(2), 2)
-                effect.EffectParameters.direction = 4
-                effect = Nothing
+                mojepres.Slides(3).TimeLine.MainSequence.AddEffect(mojepres.Slides(3).Shapes(2), 2).EffectParameters.direction = 4
                 Funkce.prejdi_na_snimek(3, mojepres)
             Case 25
                 ' The show is started only when it is not already running.
