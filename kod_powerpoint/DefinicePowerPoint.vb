@@ -176,11 +176,10 @@ Public Class DefinicePowerPoint
             Else
                 'Nastaveni kartezkeho okna
 
-                window_text = "PPTFrameClass"
-                classname = App.Caption + " - " + "PowerPoint"
-                ' The arguments are in FindWindow order (class, title), so here window_text holds
-                ' the class name. ShowWindow with 3 maximizes the window.
-                hwnd = FindWindow(window_text, classname)
+                classname = "PPTFrameClass"
+                window_text = App.Caption + " - " + "PowerPoint"
+                ' ShowWindow with 3 maximizes the window.
+                hwnd = FindWindow(classname, window_text)
                 SetForegroundWindow(hwnd)
                 ShowWindow(hwnd, 3)
 

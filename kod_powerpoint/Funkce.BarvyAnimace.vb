@@ -69,14 +69,13 @@ Partial Module Funkce
     End Sub
     Public Function OverBarvu(ByVal barva As Integer, ByVal IntervalStart As Integer, ByVal IntervalEnd As Integer) As Boolean
         OverBarvu = False
-        Dim R, G, B As Single
-        ' Arguments are deliberately shuffled: G receives hue in degrees, B saturation and R
-        ' brightness, both 0 to 1.
-        GetHSB(barva, G, B, R)
+        Dim H, S, B As Single
+        ' H receives hue in degrees, S saturation and B brightness, both 0 to 1.
+        GetHSB(barva, H, S, B)
         'ověřuji, zde se pracuje se škálou v degree
-        If G >= (IntervalStart / 255) * 360 And G <= (IntervalEnd / 255) * 360 Then
-            If B > 120 / 255 Then
-                If R > 20 / 255 And R < 235 / 255 Then OverBarvu = True
+        If H >= (IntervalStart / 255) * 360 And H <= (IntervalEnd / 255) * 360 Then
+            If S > 120 / 255 Then
+                If B > 20 / 255 And B < 235 / 255 Then OverBarvu = True
             End If
         End If
     End Function

@@ -44,15 +44,15 @@ Partial Module Funkce
     End Sub
 
     Function PocetOdstavcu(ByVal Shape As Object) As Integer
-        Dim pocit, rychlost As Integer
+        Dim pocit, odstavec As Integer
         Dim pozn As Boolean
 
-        For rychlost = 1 To Shape.TextFrame.TextRange.Paragraphs.count
+        For odstavec = 1 To Shape.TextFrame.TextRange.Paragraphs.count
             pozn = True
             ' A paragraph's character count includes its trailing break, so it must exceed 1. The
             ' last paragraph has no break, so 1 character is enough. Example: "A", empty, "B"
             ' counts 2.
-            If Shape.TextFrame.TextRange.Paragraphs(rychlost).characters.count > 1 Or (rychlost = Shape.TextFrame.TextRange.Paragraphs.count And Shape.TextFrame.TextRange.Paragraphs(rychlost).characters.count > 0) Then
+            If Shape.TextFrame.TextRange.Paragraphs(odstavec).characters.count > 1 Or (odstavec = Shape.TextFrame.TextRange.Paragraphs.count And Shape.TextFrame.TextRange.Paragraphs(odstavec).characters.count > 0) Then
                 pocit = pocit + 1
             End If
         Next
