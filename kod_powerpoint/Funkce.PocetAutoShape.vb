@@ -55,16 +55,16 @@ Partial Module Funkce
     Public Function UpravPocetObjektuAutoShape(ByVal mojepres As Object, ByVal SlideIndex As Integer, ByVal pocet As Integer, _
                                ByVal ObjectType As Integer, ByVal AutoShapeType As Integer) As Integer
         Dim rozdil As Integer = 0
-        Dim _i As Integer, _j As Integer, _poceshapes As Integer
+        Dim _i As Integer, _j As Integer, _pocet As Integer
         Dim _y As Integer
         _y = 0
 
         If (pocet > 0) Then
             _j = 1
 
-            _poceshapes = mojepres.Slides(SlideIndex).Shapes.Count
-            rozdil = _poceshapes
-            While _j <= _poceshapes
+            _pocet = mojepres.Slides(SlideIndex).Shapes.Count
+            rozdil = _pocet
+            While _j <= _pocet
                 ' And does not short-circuit, so AutoShapeType is read for every shape, not only
                 ' for those of the given type.
                 If (mojepres.Slides(SlideIndex).Shapes(_j).Type = ObjectType And _

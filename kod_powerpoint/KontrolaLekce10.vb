@@ -39,12 +39,12 @@ Module KontrolaLekce10
 
                 Case 4
 
-                    Dim mojenajiobr = NajdiObrazky(mojepres, 1)
-                    If mojenajiobr.count > 0 Then
+                    Dim obrazky = NajdiObrazky(mojepres, 1)
+                    If obrazky.count > 0 Then
 
                         ' IndexOf = 0 compares only the start of the SubAddress, so anything after
                         ' "ID,3" is accepted. Only the first picture found is checked.
-                        If mojepres.Slides(1).Shapes(mojenajiobr(0)).ActionSettings(1).Hyperlink.SubAddress.indexof(mojepres.Slides(3).SlideID & ",3") = 0 Then Vysledek = "Ano"
+                        If mojepres.Slides(1).Shapes(obrazky(0)).ActionSettings(1).Hyperlink.SubAddress.indexof(mojepres.Slides(3).SlideID & ",3") = 0 Then Vysledek = "Ano"
 
                     End If
 
@@ -71,21 +71,21 @@ Module KontrolaLekce10
                 Case 8
 
 
-                    Dim mojenajitextMaster = NajdiObjekty(mojepres, 1, 17)
-                    Dim mojetextMaster = NajdiObjektPodleTextu(mojepres, 1, mojenajitextMaster, "Sodovkárny a.s.")
+                    Dim textova_pole = NajdiObjekty(mojepres, 1, 17)
+                    Dim firma = NajdiObjektPodleTextu(mojepres, 1, textova_pole, "Sodovkárny a.s.")
 
-                    If OverHyperlinkAddress(mojepres, 1, "http://www.firma.example", mojepres.Slides(1).shapes(mojenajitextMaster(mojetextMaster)).TextFrame.TextRange.text) And (mojepres.Slides(1).shapes(mojenajitextMaster(mojetextMaster)).TextFrame.TextRange.words(1).ActionSettings(1).Action <> 0) Then
+                    If OverHyperlinkAddress(mojepres, 1, "http://www.firma.example", mojepres.Slides(1).shapes(textova_pole(firma)).TextFrame.TextRange.text) And (mojepres.Slides(1).shapes(textova_pole(firma)).TextFrame.TextRange.words(1).ActionSettings(1).Action <> 0) Then
                         Vysledek = "Ano"
                     End If
 
 
                 Case 9
 
-                    Dim mojenajitextMaster = NajdiObjekty(mojepres, 1, 17)
+                    Dim textova_pole = NajdiObjekty(mojepres, 1, 17)
 
 
-                    Dim mojetext2Master = NajdiObjektPodleTextu(mojepres, 1, mojenajitextMaster, "info@firma.example")
-                    If OverHyperlinkAddress(mojepres, 1, "info@firma.example", mojepres.Slides(1).shapes(mojenajitextMaster(mojetext2Master)).TextFrame.TextRange.text) And (mojepres.Slides(1).shapes(mojenajitextMaster(mojetext2Master)).TextFrame.TextRange.words(1).ActionSettings(1).Action <> 0) Then
+                    Dim email = NajdiObjektPodleTextu(mojepres, 1, textova_pole, "info@firma.example")
+                    If OverHyperlinkAddress(mojepres, 1, "info@firma.example", mojepres.Slides(1).shapes(textova_pole(email)).TextFrame.TextRange.text) And (mojepres.Slides(1).shapes(textova_pole(email)).TextFrame.TextRange.words(1).ActionSettings(1).Action <> 0) Then
                         Vysledek = "Ano"
                     End If
 
@@ -117,14 +117,14 @@ Module KontrolaLekce10
 
 
                 Case 13
-                    Dim mojenajiimageSlideMaster = NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 126)
+                    Dim tlacitka = NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 126)
 
 
                     ' Exactly one such button on the master is required; a duplicate fails the
                     ' task.
-                    If mojenajiimageSlideMaster.count = 1 Then
+                    If tlacitka.count = 1 Then
                         ' Action 3 is PowerPoint's ppActionFirstSlide.
-                        If mojepres.Designs(1).SlideMaster.shapes(mojenajiimageSlideMaster(0)).ActionSettings(1).Action = 3 Then
+                        If mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).ActionSettings(1).Action = 3 Then
 
                             Vysledek = "Ano"
                         End If
@@ -133,63 +133,63 @@ Module KontrolaLekce10
 
                 Case 14
 
-                    Dim mojenajiimageSlideMaster = NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 126)
-                    If mojenajiimageSlideMaster.count = 1 Then
+                    Dim tlacitka = NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 126)
+                    If tlacitka.count = 1 Then
 
                         ' Rounding width times 10 to 425 accepts only widths strictly between
                         ' 42.45 and 42.55 points, because Math.Round rounds halves to even. The
                         ' top edge must be above 84 points.
-                        If Math.Round(mojepres.Designs(1).SlideMaster.shapes(mojenajiimageSlideMaster(0)).width * 10) = 425 And Math.Round(mojepres.Designs(1).SlideMaster.shapes(mojenajiimageSlideMaster(0)).height * 10) = 425 And mojepres.Designs(1).SlideMaster.shapes(mojenajiimageSlideMaster(0)).top < 84 Then
+                        If Math.Round(mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).width * 10) = 425 And Math.Round(mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).height * 10) = 425 And mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).top < 84 Then
 
                             Vysledek = "Ano"
                         End If
                     End If
                 Case 15
-                    Dim mojenajiStoptem = NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 130)
-                    If mojenajiStoptem.count = 1 Then
+                    Dim tlacitka = NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 130)
+                    If tlacitka.count = 1 Then
 
                         ' Action 1 is ppActionNextSlide.
-                        If mojepres.Designs(1).SlideMaster.shapes(mojenajiStoptem(0)).ActionSettings(1).Action = 1 Then
+                        If mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).ActionSettings(1).Action = 1 Then
 
                             Vysledek = "Ano"
                         End If
                     End If
                 Case 16
-                    Dim mojenajiStoptem = NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 130)
-                    If mojenajiStoptem.count = 1 Then
-                        If Math.Round(mojepres.Designs(1).SlideMaster.shapes(mojenajiStoptem(0)).width * 10) = 425 And Math.Round(mojepres.Designs(1).SlideMaster.shapes(mojenajiStoptem(0)).height * 10) = 425 And mojepres.Designs(1).SlideMaster.shapes(mojenajiStoptem(0)).top < 84 Then
+                    Dim tlacitka = NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 130)
+                    If tlacitka.count = 1 Then
+                        If Math.Round(mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).width * 10) = 425 And Math.Round(mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).height * 10) = 425 And mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).top < 84 Then
 
                             Vysledek = "Ano"
                         End If
                     End If
                 Case 17
-                    Dim mojenajiKone = NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 125)
-                    If mojenajiKone.count = 1 Then
+                    Dim tlacitka = NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 125)
+                    If tlacitka.count = 1 Then
 
                         ' Action 6 is ppActionEndShow.
-                        If mojepres.Designs(1).SlideMaster.shapes(mojenajiKone(0)).ActionSettings(1).Action = 6 Then
+                        If mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).ActionSettings(1).Action = 6 Then
 
 
-                            If Porovnej(mojepres.Designs(1).SlideMaster.shapes(mojenajiKone(0)).TextFrame.TextRange.Text, "Konec") Then Vysledek = "Ano"
+                            If Porovnej(mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).TextFrame.TextRange.Text, "Konec") Then Vysledek = "Ano"
                         End If
 
                     End If
 
                 Case 18
-                    Dim mojenajiKone = NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 125)
-                    If mojenajiKone.count = 1 Then
+                    Dim tlacitka = NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 125)
+                    If tlacitka.count = 1 Then
                         ' The width is checked against 73.7 points and the height against 42.5
                         ' points, with the same rounding.
-                        If Math.Round(mojepres.Designs(1).SlideMaster.shapes(mojenajiKone(0)).width * 10) = 737 And Math.Round(mojepres.Designs(1).SlideMaster.shapes(mojenajiKone(0)).height * 10) = 425 And mojepres.Designs(1).SlideMaster.shapes(mojenajiKone(0)).top < 84 Then
+                        If Math.Round(mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).width * 10) = 737 And Math.Round(mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).height * 10) = 425 And mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).top < 84 Then
 
                             Vysledek = "Ano"
                         End If
                     End If
                 Case 19
-                    Dim mojenajiimageMaster = NajdiObjektyInSlideMaster(mojepres, 13)
-                    If mojenajiimageMaster.count > 0 Then
+                    Dim obrazky = NajdiObjektyInSlideMaster(mojepres, 13)
+                    If obrazky.count > 0 Then
 
-                        Dim actSetting = mojepres.Designs(1).SlideMaster.Shapes(mojenajiimageMaster(0)).ActionSettings(1)
+                        Dim actSetting = mojepres.Designs(1).SlideMaster.Shapes(obrazky(0)).ActionSettings(1)
                         If actSetting.Hyperlink.SubAddress.indexof(mojepres.Slides(2).SlideID & ",2") = 0 Then
                             ' -1 is the Office True value.
                             If actSetting.AnimateAction = -1 Then

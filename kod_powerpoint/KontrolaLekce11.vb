@@ -12,12 +12,12 @@ Module KontrolaLekce11
             Select Case CisloUkolu
                 Case 1
 
-                    Dim tvari = kod_powerpoint.Funkce.NajdiObjektyAutoShape(mojepres, 3, 1, 9)
-                    Dim toto_id = NajdiObjektPodleTextu(mojepres, 3, tvari, "Okysličená voda")
+                    Dim tvary = kod_powerpoint.Funkce.NajdiObjektyAutoShape(mojepres, 3, 1, 9)
+                    Dim pozice = NajdiObjektPodleTextu(mojepres, 3, tvary, "Okysličená voda")
                     ' A negative index means no shape with this text was found, so the step stays
                     ' unfinished.
-                    If toto_id >= 0 Then
-                        Dim animace = kod_powerpoint.Funkce.NajdiAnimace(mojepres, 3, tvari(toto_id))
+                    If pozice >= 0 Then
+                        Dim animace = kod_powerpoint.Funkce.NajdiAnimace(mojepres, 3, tvary(pozice))
                         ' Exactly one animation is required; a shape that carries extra effects
                         ' fails this step.
                         If animace.count = 1 Then
@@ -34,12 +34,12 @@ Module KontrolaLekce11
 
                 Case 2
 
-                    Dim tvari = NajdiObjektyAutoShape(mojepres, 3, 1, 9)
-                    Dim toto_id = NajdiObjektPodleTextu(mojepres, 3, tvari, "Okysličená voda")
+                    Dim tvary = NajdiObjektyAutoShape(mojepres, 3, 1, 9)
+                    Dim pozice = NajdiObjektPodleTextu(mojepres, 3, tvary, "Okysličená voda")
 
 
-                    If toto_id >= 0 Then
-                        Dim animace = NajdiAnimace(mojepres, 3, tvari(toto_id))
+                    If pozice >= 0 Then
+                        Dim animace = NajdiAnimace(mojepres, 3, tvary(pozice))
                         If animace.count = 1 Then
 
                             Dim animace2 = mojepres.Slides(3).TimeLine.MainSequence(animace(0))
@@ -56,11 +56,11 @@ Module KontrolaLekce11
                     End If
 
                 Case 3
-                    Dim tvari = NajdiObjektyAutoShape(mojepres, 3, 1, 9)
-                    Dim toto_id = NajdiObjektPodleTextu(mojepres, 3, tvari, "Limonády")
+                    Dim tvary = NajdiObjektyAutoShape(mojepres, 3, 1, 9)
+                    Dim pozice = NajdiObjektPodleTextu(mojepres, 3, tvary, "Limonády")
 
-                    If toto_id >= 0 Then
-                        Dim animace = NajdiAnimace(mojepres, 3, tvari(toto_id))
+                    If pozice >= 0 Then
+                        Dim animace = NajdiAnimace(mojepres, 3, tvary(pozice))
                         If animace.count = 1 Then
 
                             Dim animace2 = mojepres.Slides(3).TimeLine.MainSequence(animace(0))
@@ -78,12 +78,12 @@ Module KontrolaLekce11
                     End If
 
                 Case 5
-                    Dim tvari = NajdiObjektyAutoShape(mojepres, 3, 1, 49)
+                    Dim tvary = NajdiObjektyAutoShape(mojepres, 3, 1, 49)
                     ' Only the first matching shape is checked, even if several exist.
-                    If tvari.count >= 1 Then
+                    If tvary.count >= 1 Then
 
 
-                        Dim animace = NajdiAnimace(mojepres, 3, tvari(0))
+                        Dim animace = NajdiAnimace(mojepres, 3, tvary(0))
                         If animace.count = 3 Then
 
                             With mojepres.Slides(3).TimeLine
@@ -103,9 +103,9 @@ Module KontrolaLekce11
 
 
                 Case 6
-                    Dim tvari = NajdiObjektyAutoShape(mojepres, 3, 1, 49)
-                    If tvari.count >= 1 Then
-                        Dim animace = NajdiAnimace(mojepres, 3, tvari(0))
+                    Dim tvary = NajdiObjektyAutoShape(mojepres, 3, 1, 49)
+                    If tvary.count >= 1 Then
+                        Dim animace = NajdiAnimace(mojepres, 3, tvary(0))
                         If animace.count = 3 Then
 
                             With mojepres.Slides(3).TimeLine

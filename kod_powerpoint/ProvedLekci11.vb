@@ -14,12 +14,12 @@ Module ProvedLekci11
                 Case 1
                     'ukol: 426-11
                     'Pro prvek "Okysličená voda" nastavte časování efektů tak, aby se spouštěl po kliknutí myši.
-                    Dim radainger As Object
-                    Dim oprectidel As Object
+                    Dim tvary As Object
+                    Dim okyslicena As Object
                     Dim animace1 As Object
-                    radainger = NajdiObjektyAutoShape(mojepres, 3, 1, 9)
-                    oprectidel = NajdiObjektPodleTextu(mojepres, 3, radainger, "Okysličená voda")
-                    animace1 = NajdiAnimace(mojepres, 3, radainger(oprectidel))
+                    tvary = NajdiObjektyAutoShape(mojepres, 3, 1, 9)
+                    okyslicena = NajdiObjektPodleTextu(mojepres, 3, tvary, "Okysličená voda")
+                    animace1 = NajdiAnimace(mojepres, 3, tvary(okyslicena))
 
                     ' Existing animations on the shape are removed first, so running the exercise
                     ' again does not stack a second effect.
@@ -28,7 +28,7 @@ Module ProvedLekci11
                     'hlavní časování efektu se nastavuje použitím funkcí objektů
                     'sequence
                     'TimeLine.MainSequence - hlavní (první sequence)
-                    mojepres.Slides(3).TimeLine.MainSequence.AddEffect(mojepres.Slides(3).Shapes(radainger(oprectidel)), 10)
+                    mojepres.Slides(3).TimeLine.MainSequence.AddEffect(mojepres.Slides(3).Shapes(tvary(okyslicena)), 10)
 
 
                     prejdi_na_snimek(3, mojepres)
@@ -36,13 +36,13 @@ Module ProvedLekci11
                 Case 2
                     'ukol: 477-11
                     'Pro prvek "Okysličená voda" nastavte časování efektu tak, aby se spouštěl po klepnutí s prodlevou 2 s po předchozím efektu.
-                    Dim radainger As Object 'objekt do animace 
-                    Dim oprectidel As Object 'objekt do animace
+                    Dim tvary As Object 'objekt do animace 
+                    Dim okyslicena As Object 'objekt do animace
                     Dim animace1 As Object 'první animace
                     Dim casovani As Object 'pro jen nastavení posunutí
-                    radainger = NajdiObjektyAutoShape(mojepres, 3, 1, 9)
-                    oprectidel = NajdiObjektPodleTextu(mojepres, 3, radainger, "Okysličená voda")
-                    animace1 = NajdiAnimace(mojepres, 3, radainger(oprectidel))
+                    tvary = NajdiObjektyAutoShape(mojepres, 3, 1, 9)
+                    okyslicena = NajdiObjektPodleTextu(mojepres, 3, tvary, "Okysličená voda")
+                    animace1 = NajdiAnimace(mojepres, 3, tvary(okyslicena))
 
                     'hlavní časování efektu se nastavuje použitím funkcí objektů
                     'sequence
@@ -62,26 +62,26 @@ Module ProvedLekci11
                 Case 3
                     'ukol: 363-11
                     'Ve snímku vytvořte odkaz pro prvek "Limonády", který bude odkazovat na prvek "Okysličená voda".
-                    Dim radainger As Object 'název autoshapes v prezentaci
+                    Dim tvary As Object 'název autoshapes v prezentaci
                     Dim limonady As Object 'objekt z kolekce shapes - do animací
-                    Dim oprectidel As Object 'objekt z kolekce shapes - do animací
+                    Dim okyslicena As Object 'objekt z kolekce shapes - do animací
                     Dim animace1 As Object 'animace
 
-                    radainger = NajdiObjektyAutoShape(mojepres, 3, 1, 9)
-                    limonady = NajdiObjektPodleTextu(mojepres, 3, radainger, "Limonády")
+                    tvary = NajdiObjektyAutoShape(mojepres, 3, 1, 9)
+                    limonady = NajdiObjektPodleTextu(mojepres, 3, tvary, "Limonády")
                     ' Animations already on "Limonády" are removed before the new one is added, so
                     ' repeated runs leave a single linked effect.
-                    oprectidel = NajdiObjektPodleTextu(mojepres, 3, radainger, "Okysličená voda")
+                    okyslicena = NajdiObjektPodleTextu(mojepres, 3, tvary, "Okysličená voda")
                     'odebrání nalinkovaných animací
                     'najde animaci, která se týká linky na prvek, kde má být animace smazána
-                    animace1 = NajdiAnimace(mojepres, 3, radainger(limonady))
+                    animace1 = NajdiAnimace(mojepres, 3, tvary(limonady))
 
                     'smaže animaci, na základě funkce vyšší výše ve výpočetních funkcích
                     OdstranAnimace(mojepres, 3, animace1)
 
                     'najde animaci odkazovaného prvku,
                     'pak napojuje na jeho animaci odkazující prvek
-                    animace1 = NajdiAnimace(mojepres, 3, radainger(oprectidel))
+                    animace1 = NajdiAnimace(mojepres, 3, tvary(okyslicena))
 
                     ' ukazatel takes the effect type of the first animation on "Okysličená voda",
                     ' so "Limonády" gets the same effect, added to the end of the main sequence.
@@ -94,7 +94,7 @@ Module ProvedLekci11
                     'hlavní časování efektu se nastavuje použitím funkcí objektů
                     'sequence
                     'TimeLine.MainSequence - hlavní (první sequence)
-                    mojepres.Slides(3).TimeLine.MainSequence.AddEffect(mojepres.Slides(3).Shapes(radainger(limonady)), ukazatel)
+                    mojepres.Slides(3).TimeLine.MainSequence.AddEffect(mojepres.Slides(3).Shapes(tvary(limonady)), ukazatel)
 
                     prejdi_na_snimek(3, mojepres)
 
@@ -110,29 +110,29 @@ Module ProvedLekci11
                 Case 5
                     'ukol: 487-11
                     'Upravte vstupní efekt pro prvek "Okysličená voda" tak, aby po kliknutí trval 30 s .
-                    Dim radainger As Object 'AutoShapes
-                    Dim animace1 As Object 'animace radainger 0 první ve snímku 
+                    Dim tvary As Object 'AutoShapes
+                    Dim animace1 As Object 'animace tvary 0 první ve snímku 
                     Dim casovani As Object 'pro jen nastavení posunutí
 
-                    radainger = NajdiObjektyAutoShape(mojepres, 3, 1, 49)
+                    tvary = NajdiObjektyAutoShape(mojepres, 3, 1, 49)
 
                     ' When no matching shape is found, nothing is changed and the view stays where
                     ' it is.
-                    If radainger.count >= 1 Then
+                    If tvary.count >= 1 Then
 
-                        animace1 = NajdiAnimace(mojepres, 3, radainger(0))
+                        animace1 = NajdiAnimace(mojepres, 3, tvary(0))
 
                         OdstranAnimace(mojepres, 3, animace1)
 
                         'hlavní časování efektu se nastavuje použitím funkcí objektů
                         'sequence
                         'TimeLine.MainSequence - hlavní (první sequence)
-                        mojepres.Slides(3).TimeLine.MainSequence.AddEffect(mojepres.Slides(3).Shapes(radainger(0)), 31)
-                        mojepres.Slides(3).TimeLine.MainSequence.AddEffect(mojepres.Slides(3).Shapes(radainger(0)), 135)
+                        mojepres.Slides(3).TimeLine.MainSequence.AddEffect(mojepres.Slides(3).Shapes(tvary(0)), 31)
+                        mojepres.Slides(3).TimeLine.MainSequence.AddEffect(mojepres.Slides(3).Shapes(tvary(0)), 135)
 
                         ' Only this third added effect is kept in casovani and marked as an exit
                         ' effect; the first two stay entrance effects.
-                        casovani = mojepres.Slides(3).TimeLine.MainSequence.AddEffect(mojepres.Slides(3).Shapes(radainger(0)), 1)
+                        casovani = mojepres.Slides(3).TimeLine.MainSequence.AddEffect(mojepres.Slides(3).Shapes(tvary(0)), 1)
                         casovani.Exit = True
                         casovani = Nothing
 
@@ -142,18 +142,18 @@ Module ProvedLekci11
                 Case 6
                     'ukol: 23-11
                     'Upravte vstupní efekt pro prvek "Okysličená voda" tak, aby po kliknutí trval 30 s.
-                    Dim radainger As Object 'AutoShapes
-                    Dim animace1 As Object 'animace radainger 0 první ve snímku 
+                    Dim tvary As Object 'AutoShapes
+                    Dim animace1 As Object 'animace tvary 0 první ve snímku 
                     Dim casovani As Object 'pro jen nastavení posunutí
 
-                    radainger = NajdiObjektyAutoShape(mojepres, 3, 1, 49)
+                    tvary = NajdiObjektyAutoShape(mojepres, 3, 1, 49)
 
 
-                    If radainger.count >= 1 Then
+                    If tvary.count >= 1 Then
                         ' The next steps index animace1(0) to animace1(2), so the shape needs at
                         ' least three animations. With fewer, effects already changed stay changed
                         ' when the error stops the case.
-                        animace1 = NajdiAnimace(mojepres, 3, radainger(0))
+                        animace1 = NajdiAnimace(mojepres, 3, tvary(0))
 
                         'MainSequence - první efekt
                         casovani = mojepres.Slides(3).TimeLine.MainSequence(animace1(0))

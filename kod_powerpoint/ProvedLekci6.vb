@@ -185,11 +185,11 @@ Module ProvedLekci6
                 Case 16
                     'Vyber elipsu Výroba a ve vlastnostech elipsy v záložce velikost a pozice u velikost u šířky nastav 2,5 cm.
                     Dim elipsy = NajdiObjektyAutoShape(mojepres, 1, 1, 9)
-                    Dim cisload As Integer = NajdiObjektPodleTextu(mojepres, 1, elipsy, "Obchod")
+                    Dim obchod As Integer = NajdiObjektPodleTextu(mojepres, 1, elipsy, "Obchod")
                     ' The bottom edge ends 100 points above the slide bottom. On a 540-point
                     ' slide, Top is 540 - 100 - 80 = 360.
-                    mojepres.Slides(1).Shapes(elipsy(cisload)).Top = mojepres.SlideMaster.Height - 100 - elipsaH
-                    mojepres.Slides(1).Shapes(elipsy(cisload)).Left = najdi_stred_x(1, elipsy(0), 0, mojepres)
+                    mojepres.Slides(1).Shapes(elipsy(obchod)).Top = mojepres.SlideMaster.Height - 100 - elipsaH
+                    mojepres.Slides(1).Shapes(elipsy(obchod)).Left = najdi_stred_x(1, elipsy(0), 0, mojepres)
 
                 Case 17
                     'K šipkám proveď vizuální změnu. A třetí šipky, které se váží na poslední elipsu, nastav ve velikosti 3.
@@ -224,9 +224,9 @@ Module ProvedLekci6
 
                 Case 20
                     'K první šipce nastav naskládání animací na zobrazení a k nadpisu vyber jako trigger první šipku.
-                    Dim subor = NajdiObjekty(mojepres, 1, 6)
+                    Dim skupiny = NajdiObjekty(mojepres, 1, 6)
                     OdstranVsechnyAnimace(mojepres, 1)
-                    mojepres.Slides(1).TimeLine.MainSequence.AddEffect(mojepres.Slides(1).Shapes(subor(0)), 42)
+                    mojepres.Slides(1).TimeLine.MainSequence.AddEffect(mojepres.Slides(1).Shapes(skupiny(0)), 42)
 
                 Case 21
                     'Spusť prezentaci. Zastav prezentaci a pokračuj v tvorbě snímku 4.
@@ -276,14 +276,14 @@ Module ProvedLekci6
 
                 Case 24
                     'Ke spojovacím čarám přidej efekty také s odzadu.
-                    Dim elipsy = NajdiObjektyConnector(mojepres, 1, 1)
-                    For i As Integer = 0 To elipsy.count - 1
+                    Dim connector = NajdiObjektyConnector(mojepres, 1, 1)
+                    For i As Integer = 0 To connector.count - 1
                         ' The animations found for each connector are handed to removal before one
                         ' new effect is added for it.
-                        Dim animace As Object = NajdiAnimace(mojepres, 1, elipsy(i))
+                        Dim animace As Object = NajdiAnimace(mojepres, 1, connector(i))
                         OdstranAnimace(mojepres, 1, animace)
 
-                        With mojepres.Slides(1).TimeLine.MainSequence.AddEffect(mojepres.Slides(1).Shapes(elipsy(i)), 10)
+                        With mojepres.Slides(1).TimeLine.MainSequence.AddEffect(mojepres.Slides(1).Shapes(connector(i)), 10)
 
                             .Timing.TriggerType = 1
 
