@@ -102,7 +102,7 @@ Module KontrolaLekce1
                         vysledek = "Ano"
                     End If
                 Case 9
-                    If mojepres.Windows(1).ViewType = 7 Then
+                    If mojepres.Windows(1).ViewType = ppViewSlideSorter Then
                         vysledek = "Ano"
                     End If
                 Case 10
@@ -175,7 +175,7 @@ Module KontrolaLekce1
                 Case 13
                     ' Reading Selection.SlideRange fails when no slide is selected, and the Catch
                     ' then leaves the result empty.
-                    If mojepres.Windows(1).Selection.SlideRange.SlideIndex = 3 And mojepres.Windows(1).ViewType = 9 Then
+                    If mojepres.Windows(1).Selection.SlideRange.SlideIndex = 3 And mojepres.Windows(1).ViewType = ppViewNormal Then
                         vysledek = "Ano"
                     End If
                 Case 14
@@ -213,7 +213,7 @@ Module KontrolaLekce1
                     End If
                 Case 18
                     ' This is the same check as task 9.
-                    If mojepres.Windows(1).ViewType = 7 Then
+                    If mojepres.Windows(1).ViewType = ppViewSlideSorter Then
                         vysledek = "Ano"
                     End If
                 Case 19

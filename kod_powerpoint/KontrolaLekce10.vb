@@ -109,7 +109,7 @@ Module KontrolaLekce10
 
 
                 Case 12
-                    If over_zobrazeni(mojepres, 2) Then
+                    If over_zobrazeni(mojepres, ppViewSlideMaster) Then
 
                         Vysledek = "Ano"
 
@@ -199,7 +199,7 @@ Module KontrolaLekce10
                         End If
                     End If
                 Case 20
-                    If mojepres.Windows(1).ViewType = 7 Then Vysledek = "Ano"
+                    If mojepres.Windows(1).ViewType = ppViewSlideSorter Then Vysledek = "Ano"
 
                 Case 21
                     ' -1 means the slide is hidden.

@@ -72,7 +72,7 @@ Module KontrolaLekce11
                     End If
 
                 Case 4
-                    If over_zobrazeni(mojepres, 1) Then
+                    If over_zobrazeni(mojepres, ppViewSlide) Then
 
                         Kontrola11 = "Ano"
                     End If
@@ -129,7 +129,7 @@ Module KontrolaLekce11
 
 
                 Case 8
-                    If (mojepres.Windows(1).ViewType = 7) Then Kontrola11 = "Ano"
+                    If (mojepres.Windows(1).ViewType = ppViewSlideSorter) Then Kontrola11 = "Ano"
                 Case 9
                     ' VB's And does not short-circuit, so every property is read; any failing read
                     ' lands in the Catch.
@@ -138,7 +138,7 @@ Module KontrolaLekce11
                 Case 10
                     If (mojepres.Slides(3).SlideShowTransition.EntryEffect = 1283) And (mojepres.Slides.Range.SlideShowTransition.EntryEffect = -2) Then Kontrola11 = "Ano"
                 Case 11
-                    If (mojepres.Windows(1).ViewType = 9) Then Kontrola11 = "Ano"
+                    If (mojepres.Windows(1).ViewType = ppViewNormal) Then Kontrola11 = "Ano"
                 Case 12
                     ' The advance time must be exactly 12 after conversion; any other value fails.
                     If ((mojepres.Slides(3).SlideShowTransition.EntryEffect = 1283) And (mojepres.Slides.Range.SlideShowTransition.EntryEffect = -2)) And (mojepres.Slides(3).SlideShowTransition.AdvanceOnTime = True) And (Convert.ToDecimal(mojepres.Slides(3).SlideShowTransition.AdvanceTime) = 12) Then Kontrola11 = "Ano"

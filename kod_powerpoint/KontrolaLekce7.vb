@@ -28,7 +28,7 @@ Module KontrolaLekce7
                     End If
                 Case 5, 24
                     ' After command 1567 the window is switched to the slide sorter (7).
-                    If mojepres.Windows(1).ViewType = 7 Then vysledek = "Ano"
+                    If mojepres.Windows(1).ViewType = ppViewSlideSorter Then vysledek = "Ano"
                 Case 6
                     If mojepres.Slides(2).Shapes(1).TextFrame2.TextRange.Font.Fill.ForeColor.RGB = &HFF Then vysledek = "Ano"
                 Case 7
@@ -58,7 +58,7 @@ Module KontrolaLekce7
                     Next
                     If splneno Then vysledek = "Ano"
                 Case 13
-                    If mojepres.Windows(1).ViewType = 9 And mojepres.Windows(1).Selection.SlideRange.SlideIndex = 2 Then vysledek = "Ano"
+                    If mojepres.Windows(1).ViewType = ppViewNormal And mojepres.Windows(1).Selection.SlideRange.SlideIndex = 2 Then vysledek = "Ano"
                 Case 14
                     If mojepres.Slides(2).Shapes(2).TextFrame.TextRange.Font.Name = "Times New Roman" Then vysledek = "Ano"
                 Case 15

@@ -24,7 +24,7 @@ Module KontrolaLekce8
                 Case 4
                     If mojepres.Designs(1).SlideMaster.CustomLayouts(4).Name = "Prázdný snímek" Then vysledek = "Ano"
                 Case 5
-                    If mojepres.Windows(1).ViewType = 9 And mojepres.Windows(1).Selection.SlideRange.SlideIndex = 2 Then vysledek = "Ano"
+                    If mojepres.Windows(1).ViewType = ppViewNormal And mojepres.Windows(1).Selection.SlideRange.SlideIndex = 2 Then vysledek = "Ano"
                 Case 6
                     If mojepres.Slides(2).CustomLayout.Name = mojepres.Designs(1).SlideMaster.CustomLayouts(4).Name Then vysledek = "Ano"
                 Case 8
@@ -41,7 +41,7 @@ Module KontrolaLekce8
                 Case 12
                     If NajdiObrazkyInCustomLayout(mojepres, 4).count = 1 Then vysledek = "Ano"
                 Case 13
-                    If mojepres.Windows(1).ViewType = 9 And mojepres.Windows(1).Selection.SlideRange.SlideIndex = 1 Then vysledek = "Ano"
+                    If mojepres.Windows(1).ViewType = ppViewNormal And mojepres.Windows(1).Selection.SlideRange.SlideIndex = 1 Then vysledek = "Ano"
                 Case 14
                     Dim nazev = mojepres.Designs(1).SlideMaster.CustomLayouts(4).Name
                     If mojepres.Slides(1).CustomLayout.Name = nazev And mojepres.Slides(4).CustomLayout.Name = nazev Then vysledek = "Ano"
@@ -69,7 +69,7 @@ Module KontrolaLekce8
                         If OverPozici(.Item(6), 511.8761, 140.4378) And OverVelikost(.Item(6), 170.0787, 340.1575) Then vysledek = "Ano"
                     End With
                 Case 22
-                    If mojepres.Windows(1).ViewType = 9 And mojepres.Windows(1).Selection.SlideRange.SlideIndex = 3 Then vysledek = "Ano"
+                    If mojepres.Windows(1).ViewType = ppViewNormal And mojepres.Windows(1).Selection.SlideRange.SlideIndex = 3 Then vysledek = "Ano"
                 Case 23
                     If mojepres.Slides(3).CustomLayout.Name = mojepres.Designs(1).SlideMaster.CustomLayouts(5).Name Then vysledek = "Ano"
                 Case 24

@@ -64,7 +64,7 @@ Module ProvedLekci1
 				If zjisti_zda_bezi_prezentace(mojepres) = True Then
 					mojepres.SlideShowWindow.View.Exit()
 				End If
-				mojepres.Windows(1).ViewType = 7
+				mojepres.Windows(1).ViewType = ppViewSlideSorter
 			Case 10
 				mojepres.ApplyTemplate(FileName:=service_path & "\Flow.thmx")
 			Case 11
@@ -78,7 +78,7 @@ Module ProvedLekci1
 					mojepres.Slides(2).MoveTo(1)
 				End If
 			Case 13
-				mojepres.Windows(1).ViewType = 9
+				mojepres.Windows(1).ViewType = ppViewNormal
 				Funkce.prejdi_na_snimek(3,mojepres)
 			Case 14
 				Dim vystup_shape as Object:vystup_shape = Funkce.NajdiObjektyAutoShape(mojepres,3, 1,1)
@@ -97,7 +97,7 @@ Module ProvedLekci1
 				mojepres.Slides(4).Shapes(2).TextFrame.TextRange.text = "Okysličená voda" & vbCr & "Kojenecká voda"
 				Funkce.prejdi_na_snimek(4,mojepres)
 			Case 18
-				mojepres.Windows(1).ViewType = 7
+				mojepres.Windows(1).ViewType = ppViewSlideSorter
 			Case 19
 				' Slide 4 still has layout 16 only before the move, which keeps the move to a
 				' single run.

@@ -219,7 +219,7 @@ Module ProvedLekci10
                     End With
                 Case 20
                     'Zobrazení řazení snímků
-                    mojepres.Windows(1).ViewType = 7
+                    mojepres.Windows(1).ViewType = ppViewSlideSorter
                 Case 21
                     'Snímek 2 bude skryt
                     mojepres.Slides(2).SlideShowTransition.Hidden = True

@@ -100,7 +100,7 @@ Module ProvedLekci11
 
                 Case 4
                     'normální zobrazení a náhled animací snímku
-                    mojepres.Windows(1).ViewType = 9
+                    mojepres.Windows(1).ViewType = ppViewNormal
                     prejdi_na_snimek(3, mojepres)
 
                     ' Called after the view switch and slide change so the preview plays slide 3's
@@ -209,7 +209,7 @@ Module ProvedLekci11
                         mojepres.SlideShowWindow.View.Exit()
                     End If
                     'přepnu zobrazení okna prezentace
-                    mojepres.Windows(1).ViewType = 7
+                    mojepres.Windows(1).ViewType = ppViewSlideSorter
 
                 Case 9
                     'ukol: 154
@@ -228,7 +228,7 @@ Module ProvedLekci11
                 Case 11
                     'ukol: 205 
                     'Zobrazte snímek v režimu Normální ,zjistěte pod níčí konkrétní efekt byl přiřazen prvnímu snímku v ukolu 202.
-                    mojepres.Windows(1).ViewType = 9
+                    mojepres.Windows(1).ViewType = ppViewNormal
                     prejdi_na_snimek(3, mojepres)
 
                     'náhled přechodu snímku

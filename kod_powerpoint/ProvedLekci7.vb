@@ -34,10 +34,10 @@ Module ProvedLekci7
 
                 Case 5
                     mojepres.application.CommandBars.FindControl(ID:=1567).execute
-                    mojepres.Windows(1).ViewType = 7
+                    mojepres.Windows(1).ViewType = ppViewSlideSorter
 
                 Case 6
-                    mojepres.Windows(1).ViewType = 9
+                    mojepres.Windows(1).ViewType = ppViewNormal
                     ' The fill is made solid before its colour is set. RGB is read low byte first,
                     ' so &HFF is pure red.
                     mojepres.Slides(2).Shapes(1).TextFrame2.TextRange.Font.Fill.Solid()
@@ -90,7 +90,7 @@ Module ProvedLekci7
 
                 Case 13 'opetovne vyvolani dialogu
                     mojepres.application.CommandBars.FindControl(ID:=1567).execute
-                    mojepres.Windows(1).ViewType = 9
+                    mojepres.Windows(1).ViewType = ppViewNormal
                     mojepres.Windows(1).View.GotoSlide(2)
 
 
@@ -202,7 +202,7 @@ Module ProvedLekci7
 
                 Case 24 'vyvolani dialogoveho okna Appearance
                     mojepres.application.CommandBars.FindControl(ID:=1567).execute
-                    mojepres.Windows(1).ViewType = 7
+                    mojepres.Windows(1).ViewType = ppViewSlideSorter
 
                 Case 25
                     ' Starts the show only when none is already running.

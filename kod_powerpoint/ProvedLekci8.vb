@@ -40,7 +40,7 @@ Module ProvedLekci8
                 Case 5
                     mojepres.application.CommandBars.FindControl(ID:=1567).execute()
                     ' The view type is set before GotoSlide so the jump happens in the new view.
-                    mojepres.Windows(1).ViewType = 9
+                    mojepres.Windows(1).ViewType = ppViewNormal
                     mojepres.Windows(1).View.GotoSlide(2)
 
                 Case 6
@@ -91,7 +91,7 @@ Module ProvedLekci8
 
                 Case 13
                     mojepres.application.CommandBars.FindControl(ID:=1567).execute()
-                    mojepres.Windows(1).ViewType = 9
+                    mojepres.Windows(1).ViewType = ppViewNormal
                     mojepres.Windows(1).View.GotoSlide(1)
 
                 Case 14
@@ -156,7 +156,7 @@ Module ProvedLekci8
 
                 Case 22
                     mojepres.application.CommandBars.FindControl(ID:=1567).execute()
-                    mojepres.Windows(1).ViewType = 9
+                    mojepres.Windows(1).ViewType = ppViewNormal
                     mojepres.Windows(1).View.GotoSlide(3)
 
                 Case 23
