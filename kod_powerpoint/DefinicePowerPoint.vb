@@ -181,7 +181,7 @@ Public Class DefinicePowerPoint
                 ' ShowWindow with 3 maximizes the window.
                 hwnd = FindWindow(classname, window_text)
                 SetForegroundWindow(hwnd)
-                ShowWindow(hwnd, 3)
+                ShowWindow(hwnd, SW_MAXIMIZE)
 
                 Pres.Windows(1).Activate()
             End If
@@ -214,8 +214,8 @@ Public Class DefinicePowerPoint
             ' language, and 1029 and 1051 are Czech and Slovak.
             If _
             (CType(Math.Truncate(CType(Val(App.Version), Decimal)), Decimal) <> 15) Or _
-            Not ((App.LanguageSettings.LanguageID(2) = 1029) Or _
-            (App.LanguageSettings.LanguageID(2) = 1051)) _
+            Not ((App.LanguageSettings.LanguageID(msoLanguageIDUI) = wdCzech) Or _
+            (App.LanguageSettings.LanguageID(msoLanguageIDUI) = wdSlovak)) _
             Then
                 Vyuka.Activate()
 
@@ -281,7 +281,7 @@ Public Class DefinicePowerPoint
 
         Pres.Application.DisplayGridLines = False
 
-        Pres.Windows(1).View.DisplaySlideMiniature = 0
+        Pres.Windows(1).View.DisplaySlideMiniature = msoFalse
 
         Dim fileInfo As Object
         Dim directoryInfo As Object
@@ -317,7 +317,7 @@ Public Class DefinicePowerPoint
                 FileCopy(service_path & "\logo_pozadi.gif", documents_path & "\logo_pozadi.gif")
                 FileCopy(service_path & "\okyslicena_vetsi.jpg", documents_path & "\okyslicena_vetsi.jpg")
             Case 12
-                Pres.DisplayComments = 0
+                Pres.DisplayComments = msoFalse
                 CreateFolder_edu_learning()
                 ' Removes earlier saved outputs, including the whole prezentace_files folder, so
                 ' the lesson's tasks start without them.

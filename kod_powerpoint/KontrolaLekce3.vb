@@ -26,7 +26,7 @@ Module KontrolaLekce3
                     End With
                 Case 6
                     ' The ruler control is down (-1, msoTrue) once it has been switched on.
-                    If mojepres.Application.CommandBars.FindControl(ID:=179).State = -1 Then vysledek = "Ano"
+                    If mojepres.Application.CommandBars.FindControl(ID:=179).State = msoTrue Then vysledek = "Ano"
                 Case 7
                     With mojepres.Slides(2).Shapes(2).TextFrame.Ruler.Levels(1)
                         If .FirstMargin = 0 And .LeftMargin = 0 Then vysledek = "Ano"

@@ -362,7 +362,7 @@ Module ProvedLekci6
                         Next
                     Next
 
-                    If mojepres.application.CommandBars.FindControl(ID:=730).state = 0 Then
+                    If mojepres.application.CommandBars.FindControl(ID:=730).state = MsoBarState.msoBarNotPresent Then
                         Call mojepres.application.CommandBars.FindControl(ID:=730).execute()
 
                     End If
