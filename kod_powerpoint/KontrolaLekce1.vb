@@ -15,23 +15,23 @@ Module KontrolaLekce1
         Try
             Select Case CisloUkolu 'dle čísla úkolu určí, jaká operace se má provést
                 Case 1
-                    If Kontrola_pocet_snimku(1, 1, 1, mojepres) Then
+                    If Kontrola_pocet_snimku(1, 1, ppLayoutTitle, mojepres) Then
                         If Porovnej(mojepres.Slides(1).shapes(1).TextFrame.TextRange.text, "Představení společnosti") Then
                             vysledek = "Ano"
                         End If
                     End If
                 Case 2
-                    If Kontrola_pocet_snimku(1, 1, 1, mojepres) Then
+                    If Kontrola_pocet_snimku(1, 1, ppLayoutTitle, mojepres) Then
                         If Porovnej(mojepres.Slides(1).shapes(2).TextFrame.TextRange.text, "Sodovkárny a.s.") Then
                             vysledek = "Ano"
                         End If
                     End If
                 Case 3
-                    If Kontrola_pocet_snimku(2, 2, 12, mojepres) Then
+                    If Kontrola_pocet_snimku(2, 2, ppLayoutBlank, mojepres) Then
                         vysledek = "Ano"
                     End If
                 Case 4
-                    If Kontrola_pocet_snimku(2, 2, 12, mojepres) Then
+                    If Kontrola_pocet_snimku(2, 2, ppLayoutBlank, mojepres) Then
                         obrazce = NajdiObjektyAutoShape(mojepres, 2, 1, 1)
                         ' Exactly one match is required, so index 0 below always exists when it is
                         ' read.
@@ -46,7 +46,7 @@ Module KontrolaLekce1
                         End If
                     End If
                 Case 5
-                    If Kontrola_pocet_snimku(2, 2, 12, mojepres) Then
+                    If Kontrola_pocet_snimku(2, 2, ppLayoutBlank, mojepres) Then
                         obrazce2 = NajdiObjektyAutoShape(mojepres, 2, 1, 1)
                         If obrazce2.Count = 1 Then
                             If mojepres.Slides(2).Shapes(obrazce2(0)).TextEffect.PresetTextEffect <> -2 Then
@@ -59,7 +59,7 @@ Module KontrolaLekce1
                         End If
                     End If
                 Case 6
-                    If Kontrola_pocet_snimku(2, 2, 12, mojepres) Then
+                    If Kontrola_pocet_snimku(2, 2, ppLayoutBlank, mojepres) Then
                         obrazce3 = NajdiObjektyAutoShape(mojepres, 2, 1, 1)
                         If obrazce3.Count = 1 Then
                             If mojepres.Slides(2).Shapes(obrazce3(0)).TextEffect.PresetTextEffect <> -2 Then
@@ -82,7 +82,7 @@ Module KontrolaLekce1
                         End If
                     End If
                 Case 7
-                    If Kontrola_pocet_snimku(2, 2, 12, mojepres) Then
+                    If Kontrola_pocet_snimku(2, 2, ppLayoutBlank, mojepres) Then
                         obrazce5 = NajdiObjektyAutoShape(mojepres, 2, 1, 1)
                         If obrazce5.Count = 1 Then
                             objekty = NajdiAnimace(mojepres, 2, obrazce5(0))
@@ -114,7 +114,7 @@ Module KontrolaLekce1
                     vyhovel = False
                     ' Slide 2 is checked again here with the same text, size and animation
                     ' criteria as tasks 5 and 7.
-                    If Kontrola_pocet_snimku(3, 2, 12, mojepres) Then
+                    If Kontrola_pocet_snimku(3, 2, ppLayoutBlank, mojepres) Then
                         obrazce2 = NajdiObjektyAutoShape(mojepres, 2, 1, 1)
                         If obrazce2.Count = 1 Then
                             If mojepres.Slides(2).Shapes(obrazce2(0)).TextEffect.PresetTextEffect <> -2 Then
@@ -134,7 +134,7 @@ Module KontrolaLekce1
                     ' The slide 3 check runs only if slide 2 already passed, so both slides must
                     ' carry the same WordArt text, size and animation.
                     If vyhovel Then
-                        If Kontrola_pocet_snimku(3, 3, 12, mojepres) Then
+                        If Kontrola_pocet_snimku(3, 3, ppLayoutBlank, mojepres) Then
                             obrazce3 = NajdiObjektyAutoShape(mojepres, 3, 1, 1)
                             If obrazce3.Count = 1 Then
                                 If mojepres.Slides(3).Shapes(obrazce3(0)).TextEffect.PresetTextEffect <> -2 Then
@@ -153,7 +153,7 @@ Module KontrolaLekce1
                         End If
                     End If
                 Case 12
-                    If Kontrola_pocet_snimku(3, 1, 12, mojepres) Then
+                    If Kontrola_pocet_snimku(3, 1, ppLayoutBlank, mojepres) Then
                         ' The same WordArt and animation criteria are applied to slide 1 this
                         ' time.
                         obrazce = NajdiObjektyAutoShape(mojepres, 1, 1, 1)
@@ -179,7 +179,7 @@ Module KontrolaLekce1
                         vysledek = "Ano"
                     End If
                 Case 14
-                    If Kontrola_pocet_snimku(3, 3, 12, mojepres) Then
+                    If Kontrola_pocet_snimku(3, 3, ppLayoutBlank, mojepres) Then
                         obrazce3 = NajdiObjektyAutoShape(mojepres, 3, 1, 1)
                         If obrazce3.Count = 1 Then
                             If mojepres.Slides(3).Shapes(obrazce3(0)).TextEffect.PresetTextEffect <> -2 Then
@@ -190,17 +190,17 @@ Module KontrolaLekce1
                         End If
                     End If
                 Case 15
-                    If Kontrola_pocet_snimku(4, 4, 16, mojepres) Then
+                    If Kontrola_pocet_snimku(4, 4, ppLayoutObject, mojepres) Then
                         vysledek = "Ano"
                     End If
                 Case 16
-                    If Kontrola_pocet_snimku(4, 4, 16, mojepres) Then
+                    If Kontrola_pocet_snimku(4, 4, ppLayoutObject, mojepres) Then
                         If Porovnej(mojepres.Slides(4).shapes(1).TextFrame.TextRange.text, "Produkty") Then
                             vysledek = "Ano"
                         End If
                     End If
                 Case 17
-                    If Kontrola_pocet_snimku(4, 4, 16, mojepres) Then
+                    If Kontrola_pocet_snimku(4, 4, ppLayoutObject, mojepres) Then
                         ' There must be exactly two paragraphs; a third one fails the task.
                         If mojepres.Slides(4).Shapes(2).TextFrame.TextRange.Paragraphs.count = 2 Then
                             ' IndexOf(...) = 0 requires each paragraph to begin with the phrase.
@@ -217,7 +217,7 @@ Module KontrolaLekce1
                         vysledek = "Ano"
                     End If
                 Case 19
-                    If Kontrola_pocet_snimku(4, 4, 12, mojepres) Then
+                    If Kontrola_pocet_snimku(4, 4, ppLayoutBlank, mojepres) Then
                         obrazce3 = NajdiObjektyAutoShape(mojepres, 4, 1, 1)
                         If obrazce3.Count = 1 Then
                             If mojepres.Slides(4).Shapes(obrazce3(0)).TextEffect.PresetTextEffect <> -2 Then
@@ -237,7 +237,7 @@ Module KontrolaLekce1
                 Case 20
                     ' This task expects five slides, while task 21 expects exactly four.
                     If mojepres.Slides.Count = 5 Then
-                        If (mojepres.Slides(3).Layout = 16) And (mojepres.Slides(4).Layout = 16) Then 'kontrola formatu snímku
+                        If (mojepres.Slides(3).Layout = ppLayoutObject) And (mojepres.Slides(4).Layout = ppLayoutObject) Then 'kontrola formatu snímku
                             If mojepres.Slides(3).Shapes(2).TextFrame.TextRange.Paragraphs.count = 2 And mojepres.Slides(4).Shapes(2).TextFrame.TextRange.Paragraphs.count = 2 Then 'kontrola počtu odstavců
                                 ' Plain = compares the whole texts character for character,
                                 ' including line breaks.
@@ -249,8 +249,8 @@ Module KontrolaLekce1
                     End If
                 Case 21
                     If mojepres.Slides.Count = 4 Then
-                        ' Layouts are compared as raw interop numbers, one per slide in order.
-                        If mojepres.Slides(1).Layout = 12 And mojepres.Slides(2).Layout = 1 And mojepres.Slides(3).Layout = 16 And mojepres.Slides(4).Layout = 12 Then
+                        ' Layouts are compared one per slide, in order.
+                        If mojepres.Slides(1).Layout = ppLayoutBlank And mojepres.Slides(2).Layout = ppLayoutTitle And mojepres.Slides(3).Layout = ppLayoutObject And mojepres.Slides(4).Layout = ppLayoutBlank Then
                             vysledek = "Ano"
                         End If
                     End If

@@ -64,7 +64,7 @@ Module KontrolaLekce3
                 Case 17
                     If mojepres.Windows(1).Selection.SlideRange.SlideIndex = 4 Then vysledek = "Ano"
                 Case 18
-                    If mojepres.Slides(4).Layout = 29 Then vysledek = "Ano"
+                    If mojepres.Slides(4).Layout = ppLayoutTwoObjects Then vysledek = "Ano"
                 Case 19
                     ' Porovnej reads each paragraph break as a space, so the items are listed
                     ' separated by spaces and the paragraph counts are checked on their own.

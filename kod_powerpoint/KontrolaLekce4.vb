@@ -37,9 +37,9 @@ Module KontrolaLekce4
                 Case 9
                     If Porovnej(mojepres.Slides(3).Shapes(2).TextFrame.TextRange.Text, "Sodovkárny a.s.") Then vysledek = "Ano"
                 Case 10
-                    If Kontrola_pocet_snimku(3, 3, 1, mojepres) Then vysledek = "Ano"
+                    If Kontrola_pocet_snimku(3, 3, ppLayoutTitle, mojepres) Then vysledek = "Ano"
                 Case 11
-                    If Kontrola_pocet_snimku(3, 1, 1, mojepres) Then
+                    If Kontrola_pocet_snimku(3, 1, ppLayoutTitle, mojepres) Then
                         If Porovnej(mojepres.Slides(1).Shapes(1).TextFrame.TextRange.Text, "Představení společnosti") Then vysledek = "Ano"
                     End If
                 Case 12
@@ -51,7 +51,7 @@ Module KontrolaLekce4
                         If .Paragraphs.Count = 3 And Porovnej(.Text, "Limonády Koncentráty Voda") Then vysledek = "Ano"
                     End With
                 Case 14
-                    If Kontrola_pocet_snimku(4, 4, 16, mojepres) Then vysledek = "Ano"
+                    If Kontrola_pocet_snimku(4, 4, ppLayoutObject, mojepres) Then vysledek = "Ano"
                 Case 15
                     With mojepres.Slides(4).Shapes(2).TextFrame.TextRange
                         If .Paragraphs.Count = 6 And Porovnej(.Text, "Limonády Koncentráty Voda Sodová Okysličená Kojenecká") Then
@@ -65,7 +65,7 @@ Module KontrolaLekce4
                         End If
                     End With
                 Case 17
-                    If Kontrola_pocet_snimku(4, 4, 29, mojepres) Then vysledek = "Ano"
+                    If Kontrola_pocet_snimku(4, 4, ppLayoutTwoObjects, mojepres) Then vysledek = "Ano"
                 Case 18
                     ' The two last paragraphs were moved from the left box into the right one.
                     With mojepres.Slides(4).Shapes(3).TextFrame.TextRange
@@ -79,7 +79,7 @@ Module KontrolaLekce4
                         If Porovnej(mojepres.Slides(3).Shapes(1).TextFrame.TextRange.Text, "Produkty") Then vysledek = "Ano"
                     End If
                 Case 20
-                    If Kontrola_pocet_snimku(4, 4, 12, mojepres) Then vysledek = "Ano"
+                    If Kontrola_pocet_snimku(4, 4, ppLayoutBlank, mojepres) Then vysledek = "Ano"
                 Case 21
                     Dim pole = NajdiObjektyAutoShape(mojepres, 4, 17, 1)    ' textové pole
                     If pole.count = 1 Then

@@ -365,7 +365,7 @@ Module KontrolaLekce5
                     '   ******************************************************
                     '   Pro lekci 13 tvoříme 4 snímky ve 4 různých balíčcích
 
-                    If Kontrola_pocet_snimku(3, 3, 12, mojepres) = True Then 'ověříme zda byl porušen počet snímků v balíčku 3
+                    If Kontrola_pocet_snimku(3, 3, ppLayoutBlank, mojepres) = True Then 'ověříme zda byl porušen počet snímků v balíčku 3
 
                         ' The result of the slide-count check is passed straight through. No other
                         ' property is inspected.

@@ -14,7 +14,7 @@ Module KontrolaLekce9
             Select Case CisloUkolu
                 '1. Zkontroluje, zda je v prezentaci 16 snimku
                 Case 1
-                    If Funkce.Kontrola_pocet_snimku(ct_poc_snim:=4, ct_pozad_snim:=4, ct_celk_snim:=16, mojepres:=mojepres) = True Then Kontrola9 = "Ano"
+                    If Funkce.Kontrola_pocet_snimku(ct_poc_snim:=4, ct_pozad_snim:=4, ct_celk_snim:=ppLayoutObject, mojepres:=mojepres) = True Then Kontrola9 = "Ano"
 
                     '2. Nahradi v pozadi snimku 4 na vsudevypinat text nabídka
                 Case 2
@@ -179,7 +179,7 @@ Module KontrolaLekce9
                 Case 22
                     '1. (► 1 bod) Layout - velikost materiálu (snímků), 
                     'vhodné rozložení objektů (účelné využití prostoru).
-                    If mojepres.slides(3).Layout = 16 Then
+                    If mojepres.slides(3).Layout = ppLayoutObject Then
                         ' Width, top and left are compared after rounding with shape 2 of custom
                         ' layout 2 in the first design's slide master.
                         If Math.Round(mojepres.slides(3).Shapes(2).width) = Math.Round(mojepres.designs(1).SlideMaster.CustomLayouts(2).Shapes(2).width) And Math.Round(mojepres.slides(3).Shapes(2).top) = Math.Round(mojepres.designs(1).SlideMaster.CustomLayouts(2).Shapes(2).top) And Math.Round(mojepres.slides(3).Shapes(2).left) = Math.Round(mojepres.designs(1).SlideMaster.CustomLayouts(2).Shapes(2).left) Then Kontrola9 = "Ano"

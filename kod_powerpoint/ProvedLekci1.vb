@@ -12,7 +12,7 @@ Module ProvedLekci1
 					' The slide is added only when one slide exists, so repeating the task adds no
 					' duplicate.
 					If mojepres.Slides.Count = 1 Then
-						mojepres.Slides.Add (Index:=2, Layout:=12)
+						mojepres.Slides.Add (Index:=2, Layout:=ppLayoutBlank)
 					End If
 					Funkce.prejdi_na_snimek(2,mojepres)
 				Case 4
@@ -74,7 +74,7 @@ Module ProvedLekci1
 			Case 12
 				' Slide 1 has layout 1 only before the move. Afterwards it is the slide added with
 				' layout 12, so a rerun does not swap the slides back.
-				If mojepres.Slides(1).Layout = 1 Then
+				If mojepres.Slides(1).Layout = ppLayoutTitle Then
 					mojepres.Slides(2).MoveTo(1)
 				End If
 			Case 13
@@ -86,7 +86,7 @@ Module ProvedLekci1
 				Funkce.prejdi_na_snimek(3,mojepres)
 			Case 15
 				If mojepres.Slides.Count = 3 Then
-					mojepres.Slides.Add (Index:=4, Layout:=16)
+					mojepres.Slides.Add (Index:=4, Layout:=ppLayoutObject)
 				End If
 				Funkce.prejdi_na_snimek(4,mojepres)
 
@@ -101,11 +101,11 @@ Module ProvedLekci1
 			Case 19
 				' Slide 4 still has layout 16 only before the move, which keeps the move to a
 				' single run.
-				If mojepres.Slides(4).Layout = 16 Then
+				If mojepres.Slides(4).Layout = ppLayoutObject Then
 					mojepres.Slides(3).MoveTo(4)
 				End If
 			Case 20
-				If mojepres.Slides(3).Layout = 16 Then
+				If mojepres.Slides(3).Layout = ppLayoutObject Then
 					mojepres.Slides(3).Duplicate()
 				End If
 

@@ -84,7 +84,7 @@ Module ProvedLekci3
                 Case 17
                     prejdi_na_snimek(4, mojepres)
                 Case 18
-                    mojepres.Slides(4).Layout = 29
+                    mojepres.Slides(4).Layout = ppLayoutTwoObjects
                     prejdi_na_snimek(4, mojepres)
                 Case 19
                     ' Chr(13) separates paragraphs, giving six items here and five in shape 3.

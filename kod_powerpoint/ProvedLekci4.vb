@@ -43,7 +43,7 @@ Module ProvedLekci4
                 Case 7
 
                     If mojepres.slides.count = 2 Then
-                        mojepres.Slides.Add(Index:=3, Layout:=16)
+                        mojepres.Slides.Add(Index:=3, Layout:=ppLayoutObject)
                         ' The layout is looked up by its name "Produkt 1" in the first design's
                         ' master.
                         mojepres.slides(3).CustomLayout = mojepres.Designs(1).SlideMaster.CustomLayouts.Item(GetCustomLayoutIndex(mojepres, "Produkt 1"))
@@ -67,12 +67,12 @@ Module ProvedLekci4
                     prejdi_na_snimek(3, mojepres)
                 Case 10
 
-                    mojepres.Slides(3).Layout = 1
+                    mojepres.Slides(3).Layout = ppLayoutTitle
                     SetOutlineTab(mojepres)
                     prejdi_na_snimek(3, mojepres)
                 Case 11
 
-                    If Kontrola_pocet_snimku(3, 3, 1, mojepres) Then
+                    If Kontrola_pocet_snimku(3, 3, ppLayoutTitle, mojepres) Then
                         mojepres.slides(3).MoveTo(1)
                     End If
 
@@ -82,7 +82,7 @@ Module ProvedLekci4
 
                     If mojepres.slides.count = 3 Then
 
-                        mojepres.Slides.Add(Index:=4, Layout:=16)
+                        mojepres.Slides.Add(Index:=4, Layout:=ppLayoutObject)
                         mojepres.slides(4).CustomLayout = mojepres.Designs(1).SlideMaster.CustomLayouts.Item(GetCustomLayoutIndex(mojepres, "Produkt 1"))
 
                     End If
@@ -99,7 +99,7 @@ Module ProvedLekci4
                     prejdi_na_snimek(4, mojepres)
                 Case 14
 
-                    mojepres.Slides(4).Layout = 16
+                    mojepres.Slides(4).Layout = ppLayoutObject
                     SetOutlineTab(mojepres)
                     prejdi_na_snimek(4, mojepres)
                 Case 15
@@ -129,7 +129,7 @@ Module ProvedLekci4
                     prejdi_na_snimek(4, mojepres)
                 Case 17
 
-                    mojepres.Slides(4).Layout = 29
+                    mojepres.Slides(4).Layout = ppLayoutTwoObjects
                     SetOutlineTab(mojepres)
                     prejdi_na_snimek(4, mojepres)
                 Case 18
@@ -159,7 +159,7 @@ Module ProvedLekci4
 
                     If mojepres.slides.count = 3 Then
 
-                        mojepres.Slides.Add(Index:=4, Layout:=12)
+                        mojepres.Slides.Add(Index:=4, Layout:=ppLayoutBlank)
                     End If
 
                     SetOutlineTab(mojepres)

@@ -129,7 +129,7 @@ Module ProvedLekci5
                     ' A slide is added only when there are exactly two. With more, slide 3 is
                     ' shown as it is.
                     If mojepres.slides.count = 2 Then
-                        mojepres.Slides.Add(Index:=3, Layout:=12)
+                        mojepres.Slides.Add(Index:=3, Layout:=ppLayoutBlank)
                     End If
                     prejdi_na_snimek(3, mojepres)
                 Case 15 'přidej tvar

@@ -14,7 +14,7 @@ Public Sub Proved9(ByVal CisloUkolu As Integer, ByVal mojepres As Object)
                 ' A slide is added only when there are exactly 3, so repeating step 1 adds no
                 ' second slide.
                 If mojepres.slides.count = 3 Then
-                    mojepres.Slides.Add(Index:=4, Layout:=16)
+                    mojepres.Slides.Add(Index:=4, Layout:=ppLayoutObject)
                 End If
                 Funkce.prejdi_na_snimek(4, mojepres)
             Case 2
@@ -195,7 +195,7 @@ Public Sub Proved9(ByVal CisloUkolu As Integer, ByVal mojepres As Object)
                 Funkce.prejdi_na_snimek(3, mojepres)
             Case 22
                 ' Změna rozložení snímku
-                mojepres.Slides(3).Layout = 16
+                mojepres.Slides(3).Layout = ppLayoutObject
                 Funkce.prejdi_na_snimek(3, mojepres)
             Case 23
                 ' The theme file is expected in the DefinicePowerPoint.service_path folder.
