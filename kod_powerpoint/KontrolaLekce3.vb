@@ -11,18 +11,18 @@ Module KontrolaLekce3
             Select Case CisloUkolu
                 Case 1
                     ' 1 is ppAlignLeft.
-                    If mojepres.Slides(1).Shapes(1).TextFrame.TextRange.ParagraphFormat.Alignment = 1 And mojepres.Slides(1).Shapes(2).TextFrame.TextRange.ParagraphFormat.Alignment = 1 Then vysledek = "Ano"
+                    If mojepres.Slides(1).Shapes(1).TextFrame.TextRange.ParagraphFormat.Alignment = ppAlignLeft And mojepres.Slides(1).Shapes(2).TextFrame.TextRange.ParagraphFormat.Alignment = ppAlignLeft Then vysledek = "Ano"
                 Case 2
                     ' 4 anchors the text at the bottom, 1 at the top.
-                    If mojepres.Slides(1).Shapes(1).TextFrame.VerticalAnchor = 4 And mojepres.Slides(1).Shapes(2).TextFrame.VerticalAnchor = 1 Then vysledek = "Ano"
+                    If mojepres.Slides(1).Shapes(1).TextFrame.VerticalAnchor = msoAnchorBottom And mojepres.Slides(1).Shapes(2).TextFrame.VerticalAnchor = msoAnchorTop Then vysledek = "Ano"
                 Case 3
                     If mojepres.Windows(1).Selection.SlideRange.SlideIndex = 2 Then vysledek = "Ano"
                 Case 4
                     ' 4 is ppAlignJustify.
-                    If mojepres.Slides(2).Shapes(2).TextFrame.TextRange.ParagraphFormat.Alignment = 4 Then vysledek = "Ano"
+                    If mojepres.Slides(2).Shapes(2).TextFrame.TextRange.ParagraphFormat.Alignment = ppAlignJustify Then vysledek = "Ano"
                 Case 5
                     With mojepres.Slides(2).Shapes(2).TextFrame
-                        If .TextRange.ParagraphFormat.Bullet.Visible = 0 And .Ruler.Levels(1).LeftMargin = .Ruler.Levels(1).FirstMargin Then vysledek = "Ano"
+                        If .TextRange.ParagraphFormat.Bullet.Visible = msoFalse And .Ruler.Levels(1).LeftMargin = .Ruler.Levels(1).FirstMargin Then vysledek = "Ano"
                     End With
                 Case 6
                     ' The ruler control is down (-1, msoTrue) once it has been switched on.
@@ -37,17 +37,17 @@ Module KontrolaLekce3
                     Dim animace = NajdiAnimace(mojepres, 2, 2)
                     If animace.count = 1 Then
                         With mojepres.Slides(2).TimeLine.MainSequence(animace(0))
-                            If .EffectType = 10 And .Timing.Duration = 2 Then vysledek = "Ano"
+                            If .EffectType = msoAnimEffectFade And .Timing.Duration = 2 Then vysledek = "Ano"
                         End With
                     End If
                 Case 10
                     If mojepres.Windows(1).Selection.SlideRange.SlideIndex = 3 Then vysledek = "Ano"
                 Case 11
                     With mojepres.Slides(3).Shapes(2).TextFrame
-                        If .TextRange.ParagraphFormat.Bullet.Visible = 0 And .Ruler.Levels(1).LeftMargin = .Ruler.Levels(1).FirstMargin Then vysledek = "Ano"
+                        If .TextRange.ParagraphFormat.Bullet.Visible = msoFalse And .Ruler.Levels(1).LeftMargin = .Ruler.Levels(1).FirstMargin Then vysledek = "Ano"
                     End With
                 Case 12
-                    If mojepres.Slides(3).Shapes(2).TextFrame.TextRange.ParagraphFormat.Alignment = 4 Then vysledek = "Ano"
+                    If mojepres.Slides(3).Shapes(2).TextFrame.TextRange.ParagraphFormat.Alignment = ppAlignJustify Then vysledek = "Ano"
                 Case 13
                     With mojepres.Slides(3).Shapes(2).TextFrame.Ruler.Levels(1)
                         If .FirstMargin = 0 And .LeftMargin = 0 Then vysledek = "Ano"
@@ -86,9 +86,9 @@ Module KontrolaLekce3
                     If mojepres.Slides(4).Shapes(3).TextFrame.TextRange.Lines(1).ParagraphFormat.Bullet.StartValue = 7 Then vysledek = "Ano"
                 Case 22, 23
                     ' The tasks differ only in the text level the effect is built by.
-                    If OverAnimace(mojepres, 4, 2, 2, 4, If(CisloUkolu = 22, msoAnimateTextByFirstLevel, msoAnimateTextByAllLevels)) Then vysledek = "Ano"
+                    If OverAnimace(mojepres, 4, 2, msoAnimEffectFly, msoAnimDirectionLeft, If(CisloUkolu = 22, msoAnimateTextByFirstLevel, msoAnimateTextByAllLevels)) Then vysledek = "Ano"
                 Case 24, 25
-                    If OverAnimace(mojepres, 4, 3, 2, 2, If(CisloUkolu = 24, msoAnimateTextByFirstLevel, msoAnimateTextByAllLevels)) Then vysledek = "Ano"
+                    If OverAnimace(mojepres, 4, 3, msoAnimEffectFly, msoAnimDirectionRight, If(CisloUkolu = 24, msoAnimateTextByFirstLevel, msoAnimateTextByAllLevels)) Then vysledek = "Ano"
                 Case 26
                     If zjisti_zda_bezi_prezentace(mojepres) Then vysledek = "Ano"
                 Case Else

@@ -81,7 +81,7 @@ Module KontrolaLekce4
                 Case 20
                     If Kontrola_pocet_snimku(4, 4, ppLayoutBlank, mojepres) Then vysledek = "Ano"
                 Case 21
-                    Dim pole = NajdiObjektyAutoShape(mojepres, 4, 17, 1)    ' textové pole
+                    Dim pole = NajdiObjektyAutoShape(mojepres, 4, msoTextBox, msoShapeRectangle)    ' textové pole
                     If pole.count = 1 Then
                         If Porovnej(mojepres.Slides(4).Shapes(pole(0)).TextFrame.TextRange.Text, "Děkujeme za pozornost") Then vysledek = "Ano"
                     End If

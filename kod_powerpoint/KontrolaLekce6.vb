@@ -14,9 +14,9 @@ Module KontrolaLekce6
             ' chyba whatever the slide holds.
             Dim kolecka As Object = Nothing, elipsy As Object = Nothing, spojnice As Object = Nothing
             If CisloUkolu >= 1 And CisloUkolu <= 26 Then
-                kolecka = NajdiObjektyAutoShape(mojepres, 1, 1, 1)
-                elipsy = NajdiObjektyAutoShape(mojepres, 1, 1, 9)
-                spojnice = NajdiObjektyConnector(mojepres, 1, 1)
+                kolecka = NajdiObjektyAutoShape(mojepres, 1, msoAutoShape, msoShapeRectangle)
+                elipsy = NajdiObjektyAutoShape(mojepres, 1, msoAutoShape, msoShapeOval)
+                spojnice = NajdiObjektyConnector(mojepres, 1, msoConnectorStraight)
             End If
 
             Select Case CisloUkolu
@@ -26,7 +26,7 @@ Module KontrolaLekce6
                     If Porovnej(mojepres.Slides(1).Shapes(kolecka(0)).TextFrame.TextRange.Text, "Představenstvo") Then vysledek = "Ano"
                 Case 3
                     With mojepres.Slides(1).Shapes(kolecka(0))
-                        If .TextFrame.TextRange.Font.Size = 24 And .TextFrame2.TextRange.Font.Shadow.Visible = -1 Then vysledek = "Ano"
+                        If .TextFrame.TextRange.Font.Size = 24 And .TextFrame2.TextRange.Font.Shadow.Visible = msoTrue Then vysledek = "Ano"
                     End With
                 Case 4
                     ' The width is the width of the text's lines plus 60 points, the height 72.
@@ -39,13 +39,13 @@ Module KontrolaLekce6
                     End With
                 Case 5
                     With mojepres.Slides(1).Shapes(kolecka(0)).TextFrame
-                        If .TextRange.ParagraphFormat.Alignment = 2 And .VerticalAnchor = 4 Then vysledek = "Ano"
+                        If .TextRange.ParagraphFormat.Alignment = ppAlignCenter And .VerticalAnchor = msoAnchorBottom Then vysledek = "Ano"
                     End With
                 Case 6
                     If OverPozici(mojepres.Slides(1).Shapes(kolecka(0)), najdi_stred_x(1, kolecka(0), 0, mojepres), 100) Then vysledek = "Ano"
                 Case 7
                     With mojepres.Slides(1).Shapes(kolecka(0))
-                        If .ThreeD.BevelTopType = 3 And .Reflection.Type = 3 Then vysledek = "Ano"
+                        If .ThreeD.BevelTopType = msoBevelCircle And .Reflection.Type = msoReflectionType3 Then vysledek = "Ano"
                     End With
                 Case 8
                     If elipsy.count = 1 Then vysledek = "Ano"
@@ -58,10 +58,10 @@ Module KontrolaLekce6
                         If .Fill.ForeColor.RGB = vzor.Fill.ForeColor.RGB And .ThreeD.BevelTopType = vzor.ThreeD.BevelTopType And .Reflection.Type = vzor.Reflection.Type Then vysledek = "Ano"
                     End With
                 Case 11
-                    If mojepres.Slides(1).Shapes(elipsy(0)).Fill.ForeColor.SchemeColor = 6 Then vysledek = "Ano"
+                    If mojepres.Slides(1).Shapes(elipsy(0)).Fill.ForeColor.SchemeColor = ppAccent1 Then vysledek = "Ano"
                 Case 12
                     With mojepres.Slides(1).Shapes(elipsy(0)).TextFrame
-                        If .TextRange.ParagraphFormat.Alignment = 2 And .VerticalAnchor = 3 Then vysledek = "Ano"
+                        If .TextRange.ParagraphFormat.Alignment = ppAlignCenter And .VerticalAnchor = msoAnchorMiddle Then vysledek = "Ano"
                     End With
                 Case 13
                     ' Three ellipses at the slide's vertical centre: 20 points from the left edge,
@@ -98,7 +98,7 @@ Module KontrolaLekce6
                         Dim splneno As Boolean = True
                         For i As Integer = 0 To 2
                             With mojepres.Slides(1).Shapes(spojnice(i))
-                                If Not (.Line.Visible = -1 And .ConnectorFormat.EndConnectedShape.AutoShapeType = 9) Then splneno = False
+                                If Not (.Line.Visible = msoTrue And .ConnectorFormat.EndConnectedShape.AutoShapeType = msoShapeOval) Then splneno = False
                             End With
                         Next
                         If splneno Then vysledek = "Ano"
@@ -117,25 +117,25 @@ Module KontrolaLekce6
                         With mojepres.Slides(1).Shapes(spojnice(i))
                             If CisloUkolu = 18 OrElse Porovnej(.ConnectorFormat.EndConnectedShape.TextFrame.TextRange.Text, "Výroba") Then
                                 pocet = pocet + 1
-                                If Not (.Line.BeginArrowheadStyle = 1 And .Line.EndArrowheadStyle = 3 And CInt(.Line.Weight) = 3) Then splneno = False
+                                If Not (.Line.BeginArrowheadStyle = msoArrowheadNone And .Line.EndArrowheadStyle = msoArrowheadOpen And CInt(.Line.Weight) = 3) Then splneno = False
                             End If
                         End With
                     Next
                     If pocet > 0 And splneno Then vysledek = "Ano"
                 Case 19
-                    If NajdiObjekty(mojepres, 1, 6).count = 1 Then vysledek = "Ano"
+                    If NajdiObjekty(mojepres, 1, msoGroup).count = 1 Then vysledek = "Ano"
                 Case 20
-                    Dim skupiny = NajdiObjekty(mojepres, 1, 6)
+                    Dim skupiny = NajdiObjekty(mojepres, 1, msoGroup)
                     Dim animace = NajdiAnimace(mojepres, 1, skupiny(0))
                     If animace.count = 1 Then
-                        If mojepres.Slides(1).TimeLine.MainSequence(animace(0)).EffectType = 42 Then vysledek = "Ano"
+                        If mojepres.Slides(1).TimeLine.MainSequence(animace(0)).EffectType = msoAnimEffectDescend Then vysledek = "Ano"
                     End If
                 Case 21
                     If zjisti_zda_bezi_prezentace(mojepres) Then
                         If mojepres.SlideShowWindow.View.CurrentShowPosition = 1 Then vysledek = "Ano"
                     End If
                 Case 22
-                    If Not zjisti_zda_bezi_prezentace(mojepres) And NajdiObjekty(mojepres, 1, 6).count = 0 Then vysledek = "Ano"
+                    If Not zjisti_zda_bezi_prezentace(mojepres) And NajdiObjekty(mojepres, 1, msoGroup).count = 0 Then vysledek = "Ano"
                 Case 23
                     ' The rectangle and every ellipse appear on a click.
                     Dim splneno As Boolean = OverNabeh(mojepres, kolecka(0))
@@ -186,7 +186,7 @@ Module KontrolaLekce6
         Dim animace = NajdiAnimace(mojepres, 1, objekt)
         If animace.count <> 1 Then Return False
         With mojepres.Slides(1).TimeLine.MainSequence(animace(0))
-            Return .EffectType = 10 And .Timing.TriggerType = 1
+            Return .EffectType = msoAnimEffectFade And .Timing.TriggerType = msoAnimTriggerOnPageClick
         End With
     End Function
 End Module

@@ -15,15 +15,15 @@ Module KontrolaLekce7
                     If over_zobrazeni(mojepres, ppViewSlideMaster) Then vysledek = "Ano"
                 Case 2
                     With mojepres.Designs(1).SlideMaster.Shapes(10).TextFrame.TextRange.Font
-                        If .Size = 44 And .Name = "Cambria" And .Bold = -1 Then vysledek = "Ano"
+                        If .Size = 44 And .Name = "Cambria" And .Bold = msoTrue Then vysledek = "Ano"
                     End With
                 Case 3
-                    If mojepres.Designs(1).SlideMaster.Shapes(10).TextFrame2.TextRange.Font.WordArtFormat = 39 Then vysledek = "Ano"
+                    If mojepres.Designs(1).SlideMaster.Shapes(10).TextFrame2.TextRange.Font.WordArtFormat = msoTextEffect40 Then vysledek = "Ano"
                 Case 4
                     Dim animace = NajdiAnimaceInSlideMaster(mojepres, 10)
                     If animace.count = 1 Then
                         With mojepres.Designs(1).SlideMaster.TimeLine.MainSequence(animace(0))
-                            If .EffectType = 2 And .EffectParameters.Direction = 1 Then vysledek = "Ano"
+                            If .EffectType = msoAnimEffectFly And .EffectParameters.Direction = msoAnimDirectionUp Then vysledek = "Ano"
                         End With
                     End If
                 Case 5, 24
@@ -43,7 +43,7 @@ Module KontrolaLekce7
                         If .IndentLevel = 1 Then
                             With .ParagraphFormat.Bullet
                                 ' RelativeSize is a single-precision number, so it is rounded.
-                                If .Visible = -1 And .Font.Name = "Wingdings" And .Font.Color.SchemeColor = 7 And .Character = 165 And Math.Round(.RelativeSize, 2) = 0.8 Then vysledek = "Ano"
+                                If .Visible = msoTrue And .Font.Name = "Wingdings" And .Font.Color.SchemeColor = ppAccent2 And .Character = 165 And Math.Round(.RelativeSize, 2) = 0.8 Then vysledek = "Ano"
                             End With
                         End If
                     End With
@@ -53,7 +53,7 @@ Module KontrolaLekce7
                     Dim splneno As Boolean = animace.count > 0
                     For i As Integer = 0 To animace.count - 1
                         With mojepres.Designs(1).SlideMaster.TimeLine.MainSequence(animace(i))
-                            If Not (.EffectType = 2 And .EffectParameters.Direction = 4) Then splneno = False
+                            If Not (.EffectType = msoAnimEffectFly And .EffectParameters.Direction = msoAnimDirectionLeft) Then splneno = False
                         End With
                     Next
                     If splneno Then vysledek = "Ano"
@@ -84,12 +84,12 @@ Module KontrolaLekce7
                     Next
                     If splneno Then vysledek = "Ano"
                 Case 21
-                    If NajdiObjektyInSlideMaster(mojepres, 13).count = 1 Then vysledek = "Ano"
+                    If NajdiObjektyInSlideMaster(mojepres, msoPicture).count = 1 Then vysledek = "Ano"
                 Case 22
-                    Dim obrazky = NajdiObjektyInSlideMaster(mojepres, 13)
+                    Dim obrazky = NajdiObjektyInSlideMaster(mojepres, msoPicture)
                     If OverVelikost(mojepres.Designs(1).SlideMaster.Shapes(obrazky(0)), 85.03937, 85.03937) Then vysledek = "Ano"
                 Case 23
-                    Dim obrazky = NajdiObjektyInSlideMaster(mojepres, 13)
+                    Dim obrazky = NajdiObjektyInSlideMaster(mojepres, msoPicture)
                     If OverPozici(mojepres.Designs(1).SlideMaster.Shapes(obrazky(0)), 603.7795, 34.01575) Then vysledek = "Ano"
                 Case 25
                     If zjisti_zda_bezi_prezentace(mojepres) Then vysledek = "Ano"
@@ -108,8 +108,8 @@ Module KontrolaLekce7
     Private Function OverZapati(ByVal zapati As Object, ByVal ukol As Integer) As Boolean
         If ukol = 17 Then
             Dim dnes As String = Today.Day.ToString & "." & Today.Month.ToString & "." & Today.Year.ToString
-            Return zapati.DateAndTime.Visible = -1 And zapati.DateAndTime.UseFormat = 0 And zapati.DateAndTime.Text = dnes And zapati.SlideNumber.Visible = -1
+            Return zapati.DateAndTime.Visible = msoTrue And zapati.DateAndTime.UseFormat = msoFalse And zapati.DateAndTime.Text = dnes And zapati.SlideNumber.Visible = msoTrue
         End If
-        Return zapati.Footer.Visible = -1 And zapati.Footer.Text = "Sodovkárny a.s."
+        Return zapati.Footer.Visible = msoTrue And zapati.Footer.Text = "Sodovkárny a.s."
     End Function
 End Module

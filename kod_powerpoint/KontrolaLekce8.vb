@@ -36,7 +36,7 @@ Module KontrolaLekce8
                 Case 11
                     ' A title placeholder 397 points from the top, its text centred (2).
                     With mojepres.Designs(1).SlideMaster.CustomLayouts(4).Shapes(1)
-                        If Math.Round(.Top) = 397 And .TextFrame.TextRange.ParagraphFormat.Alignment = 2 Then vysledek = "Ano"
+                        If Math.Round(.Top) = 397 And .TextFrame.TextRange.ParagraphFormat.Alignment = ppAlignCenter Then vysledek = "Ano"
                     End With
                 Case 12
                     If NajdiObrazkyInCustomLayout(mojepres, 4).count = 1 Then vysledek = "Ano"
@@ -56,7 +56,7 @@ Module KontrolaLekce8
                     If OverVelikost(mojepres.Designs(1).SlideMaster.CustomLayouts(5).Shapes(5), 425.1968, 340.1575) Then vysledek = "Ano"
                 Case 19
                     With mojepres.Designs(1).SlideMaster.CustomLayouts(5).Shapes(5).TextFrame.TextRange.ParagraphFormat
-                        If .Bullet.Visible = 0 And .Alignment = 4 Then vysledek = "Ano"
+                        If .Bullet.Visible = msoFalse And .Alignment = ppAlignJustify Then vysledek = "Ano"
                     End With
                 Case 20
                     With mojepres.Designs(1).SlideMaster.CustomLayouts(5).Shapes
@@ -76,7 +76,7 @@ Module KontrolaLekce8
                     ' The picture fills the picture placeholder (shape 3), or lies on the slide at
                     ' the placeholder's corner.
                     With mojepres.Slides(3)
-                        If .Shapes(3).PlaceholderFormat.ContainedType = 13 Then
+                        If .Shapes(3).PlaceholderFormat.ContainedType = msoPicture Then
                             vysledek = "Ano"
                         Else
                             For Each obrazek In NajdiObrazky(mojepres, 3)
