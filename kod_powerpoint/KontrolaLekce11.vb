@@ -12,7 +12,7 @@ Module KontrolaLekce11
             Select Case CisloUkolu
                 Case 1
 
-                    Dim tvary = kod_powerpoint.Funkce.NajdiObjektyAutoShape(mojepres, 3, 1, 9)
+                    Dim tvary = kod_powerpoint.Funkce.NajdiObjektyAutoShape(mojepres, 3, msoAutoShape, msoShapeOval)
                     Dim pozice = NajdiObjektPodleTextu(mojepres, 3, tvary, "Okysličená voda")
                     ' A negative index means no shape with this text was found, so the step stays
                     ' unfinished.
@@ -25,7 +25,7 @@ Module KontrolaLekce11
                             ' animace holds positions used to index MainSequence, not the effect
                             ' objects themselves.
                             Dim animace2 = mojepres.Slides(3).TimeLine.MainSequence(animace(0))
-                            If animace2.EffectType = 10 Then
+                            If animace2.EffectType = msoAnimEffectFade Then
                                 Kontrola11 = "Ano"
                             End If
 
@@ -34,7 +34,7 @@ Module KontrolaLekce11
 
                 Case 2
 
-                    Dim tvary = NajdiObjektyAutoShape(mojepres, 3, 1, 9)
+                    Dim tvary = NajdiObjektyAutoShape(mojepres, 3, msoAutoShape, msoShapeOval)
                     Dim pozice = NajdiObjektPodleTextu(mojepres, 3, tvary, "Okysličená voda")
 
 
@@ -44,10 +44,10 @@ Module KontrolaLekce11
 
                             Dim animace2 = mojepres.Slides(3).TimeLine.MainSequence(animace(0))
 
-                            If animace2.EffectType = 10 Then
+                            If animace2.EffectType = msoAnimEffectFade Then
                                 ' This is the same shape and effect as step 1, now also requiring
                                 ' trigger type 3 and a delay of exactly 2.
-                                If (animace2.Timing.TriggerType = 3) And (animace2.Timing.TriggerDelayTime = 2) Then
+                                If (animace2.Timing.TriggerType = msoAnimTriggerAfterPrevious) And (animace2.Timing.TriggerDelayTime = 2) Then
                                     Kontrola11 = "Ano"
                                 End If
                             End If
@@ -56,7 +56,7 @@ Module KontrolaLekce11
                     End If
 
                 Case 3
-                    Dim tvary = NajdiObjektyAutoShape(mojepres, 3, 1, 9)
+                    Dim tvary = NajdiObjektyAutoShape(mojepres, 3, msoAutoShape, msoShapeOval)
                     Dim pozice = NajdiObjektPodleTextu(mojepres, 3, tvary, "Limonády")
 
                     If pozice >= 0 Then
@@ -64,7 +64,7 @@ Module KontrolaLekce11
                         If animace.count = 1 Then
 
                             Dim animace2 = mojepres.Slides(3).TimeLine.MainSequence(animace(0))
-                            If animace2.EffectType = 10 Then
+                            If animace2.EffectType = msoAnimEffectFade Then
                                 Kontrola11 = "Ano"
                             End If
 
@@ -78,7 +78,7 @@ Module KontrolaLekce11
                     End If
 
                 Case 5
-                    Dim tvary = NajdiObjektyAutoShape(mojepres, 3, 1, 49)
+                    Dim tvary = NajdiObjektyAutoShape(mojepres, 3, msoAutoShape, msoShapeStripedRightArrow)
                     ' Only the first matching shape is checked, even if several exist.
                     If tvary.count >= 1 Then
 
@@ -89,9 +89,9 @@ Module KontrolaLekce11
                             With mojepres.Slides(3).TimeLine
                                 ' The three effects are read in the order NajdiAnimace lists them,
                                 ' so that order must match the expected sequence.
-                                If .MainSequence(animace(0)).EffectType = 31 Then
-                                    If .MainSequence(animace(1)).EffectType = 135 Then
-                                        If (.MainSequence(animace(2)).EffectType = 1) And (.MainSequence(animace(2)).Exit = True) Then
+                                If .MainSequence(animace(0)).EffectType = msoAnimEffectGrowAndTurn Then
+                                    If .MainSequence(animace(1)).EffectType = msoAnimEffectPathTurnDown Then
+                                        If (.MainSequence(animace(2)).EffectType = msoAnimEffectAppear) And (.MainSequence(animace(2)).Exit = True) Then
                                             Kontrola11 = "Ano"
                                         End If
                                     End If
@@ -103,7 +103,7 @@ Module KontrolaLekce11
 
 
                 Case 6
-                    Dim tvary = NajdiObjektyAutoShape(mojepres, 3, 1, 49)
+                    Dim tvary = NajdiObjektyAutoShape(mojepres, 3, msoAutoShape, msoShapeStripedRightArrow)
                     If tvary.count >= 1 Then
                         Dim animace = NajdiAnimace(mojepres, 3, tvary(0))
                         If animace.count = 3 Then
@@ -111,9 +111,9 @@ Module KontrolaLekce11
                             With mojepres.Slides(3).TimeLine
                                 ' Repeats step 5 and additionally requires every effect to use
                                 ' trigger type 3 with no delay.
-                                If (.MainSequence(animace(0)).EffectType = 31) And (.MainSequence(animace(0)).Timing.TriggerType = 3) And (.MainSequence(animace(0)).Timing.TriggerDelayTime = 0) Then
-                                    If (.MainSequence(animace(1)).EffectType = 135) And (.MainSequence(animace(1)).Timing.TriggerType = 3) And (.MainSequence(animace(1)).Timing.TriggerDelayTime = 0) Then
-                                        If (.MainSequence(animace(2)).EffectType = 1) And (.MainSequence(animace(2)).Timing.TriggerType = 3) And (.MainSequence(animace(2)).Timing.TriggerDelayTime = 0) And (.MainSequence(animace(2)).Exit = True) Then
+                                If (.MainSequence(animace(0)).EffectType = msoAnimEffectGrowAndTurn) And (.MainSequence(animace(0)).Timing.TriggerType = msoAnimTriggerAfterPrevious) And (.MainSequence(animace(0)).Timing.TriggerDelayTime = 0) Then
+                                    If (.MainSequence(animace(1)).EffectType = msoAnimEffectPathTurnDown) And (.MainSequence(animace(1)).Timing.TriggerType = msoAnimTriggerAfterPrevious) And (.MainSequence(animace(1)).Timing.TriggerDelayTime = 0) Then
+                                        If (.MainSequence(animace(2)).EffectType = msoAnimEffectAppear) And (.MainSequence(animace(2)).Timing.TriggerType = msoAnimTriggerAfterPrevious) And (.MainSequence(animace(2)).Timing.TriggerDelayTime = 0) And (.MainSequence(animace(2)).Exit = True) Then
                                             Kontrola11 = "Ano"
                                         End If
                                     End If
@@ -133,31 +133,31 @@ Module KontrolaLekce11
                 Case 9
                     ' VB's And does not short-circuit, so every property is read; any failing read
                     ' lands in the Catch.
-                    If (mojepres.Slides(3).SlideShowTransition.EntryEffect = 1281) And (mojepres.Slides.Range.SlideShowTransition.EntryEffect = -2) Then Kontrola11 = "Ano"
+                    If (mojepres.Slides(3).SlideShowTransition.EntryEffect = ppEffectCoverLeft) And (mojepres.Slides.Range.SlideShowTransition.EntryEffect = ppEffectMixed) Then Kontrola11 = "Ano"
 
                 Case 10
-                    If (mojepres.Slides(3).SlideShowTransition.EntryEffect = 1283) And (mojepres.Slides.Range.SlideShowTransition.EntryEffect = -2) Then Kontrola11 = "Ano"
+                    If (mojepres.Slides(3).SlideShowTransition.EntryEffect = ppEffectCoverRight) And (mojepres.Slides.Range.SlideShowTransition.EntryEffect = ppEffectMixed) Then Kontrola11 = "Ano"
                 Case 11
                     If (mojepres.Windows(1).ViewType = ppViewNormal) Then Kontrola11 = "Ano"
                 Case 12
                     ' The advance time must be exactly 12 after conversion; any other value fails.
-                    If ((mojepres.Slides(3).SlideShowTransition.EntryEffect = 1283) And (mojepres.Slides.Range.SlideShowTransition.EntryEffect = -2)) And (mojepres.Slides(3).SlideShowTransition.AdvanceOnTime = True) And (Convert.ToDecimal(mojepres.Slides(3).SlideShowTransition.AdvanceTime) = 12) Then Kontrola11 = "Ano"
+                    If ((mojepres.Slides(3).SlideShowTransition.EntryEffect = ppEffectCoverRight) And (mojepres.Slides.Range.SlideShowTransition.EntryEffect = ppEffectMixed)) And (mojepres.Slides(3).SlideShowTransition.AdvanceOnTime = True) And (Convert.ToDecimal(mojepres.Slides(3).SlideShowTransition.AdvanceTime) = 12) Then Kontrola11 = "Ano"
 
                 Case 13
-                    If ((mojepres.Slides(1).SlideShowTransition.EntryEffect = 1284) And (mojepres.Slides(2).SlideShowTransition.EntryEffect = 1284) And (mojepres.Slides.Range.SlideShowTransition.EntryEffect = -2)) Then Kontrola11 = "Ano"
+                    If ((mojepres.Slides(1).SlideShowTransition.EntryEffect = ppEffectCoverDown) And (mojepres.Slides(2).SlideShowTransition.EntryEffect = ppEffectCoverDown) And (mojepres.Slides.Range.SlideShowTransition.EntryEffect = ppEffectMixed)) Then Kontrola11 = "Ano"
                 Case 14
                     ' Slide 1 must advance on time after 5, while slide 2 must not advance on
                     ' time.
-                    If ((mojepres.Slides(1).SlideShowTransition.EntryEffect = 1284) And (mojepres.Slides(1).SlideShowTransition.AdvanceOnTime = True) And (mojepres.Slides(2).SlideShowTransition.AdvanceOnTime = False) And (Convert.ToDecimal(mojepres.Slides(1).SlideShowTransition.AdvanceTime) = 5) And (mojepres.Slides.Range.SlideShowTransition.EntryEffect = -2)) Then Kontrola11 = "Ano"
+                    If ((mojepres.Slides(1).SlideShowTransition.EntryEffect = ppEffectCoverDown) And (mojepres.Slides(1).SlideShowTransition.AdvanceOnTime = True) And (mojepres.Slides(2).SlideShowTransition.AdvanceOnTime = False) And (Convert.ToDecimal(mojepres.Slides(1).SlideShowTransition.AdvanceTime) = 5) And (mojepres.Slides.Range.SlideShowTransition.EntryEffect = ppEffectMixed)) Then Kontrola11 = "Ano"
                 Case 15
                     If zjisti_zda_bezi_prezentace(mojepres) Then
                         Kontrola11 = "Ano"
                     End If
 
                 Case 16
-                    If ((mojepres.Slides(2).SlideShowTransition.EntryEffect = 0) And (mojepres.Slides.Range.SlideShowTransition.EntryEffect = -2)) Then Kontrola11 = "Ano"
+                    If ((mojepres.Slides(2).SlideShowTransition.EntryEffect = ppEffectNone) And (mojepres.Slides.Range.SlideShowTransition.EntryEffect = ppEffectMixed)) Then Kontrola11 = "Ano"
                 Case 17
-                    If (mojepres.Slides.Range.SlideShowTransition.EntryEffect = 3849) Then Kontrola11 = "Ano"
+                    If (mojepres.Slides.Range.SlideShowTransition.EntryEffect = ppEffectFadeSmoothly) Then Kontrola11 = "Ano"
 
 
                 Case 18

@@ -17,7 +17,7 @@ Module ProvedLekci11
                     Dim tvary As Object
                     Dim okyslicena As Object
                     Dim animace1 As Object
-                    tvary = NajdiObjektyAutoShape(mojepres, 3, 1, 9)
+                    tvary = NajdiObjektyAutoShape(mojepres, 3, msoAutoShape, msoShapeOval)
                     okyslicena = NajdiObjektPodleTextu(mojepres, 3, tvary, "Okysličená voda")
                     animace1 = NajdiAnimace(mojepres, 3, tvary(okyslicena))
 
@@ -28,7 +28,7 @@ Module ProvedLekci11
                     'hlavní časování efektu se nastavuje použitím funkcí objektů
                     'sequence
                     'TimeLine.MainSequence - hlavní (první sequence)
-                    mojepres.Slides(3).TimeLine.MainSequence.AddEffect(mojepres.Slides(3).Shapes(tvary(okyslicena)), 10)
+                    mojepres.Slides(3).TimeLine.MainSequence.AddEffect(mojepres.Slides(3).Shapes(tvary(okyslicena)), msoAnimEffectFade)
 
 
                     prejdi_na_snimek(3, mojepres)
@@ -40,7 +40,7 @@ Module ProvedLekci11
                     Dim okyslicena As Object 'objekt do animace
                     Dim animace1 As Object 'první animace
                     Dim casovani As Object 'pro jen nastavení posunutí
-                    tvary = NajdiObjektyAutoShape(mojepres, 3, 1, 9)
+                    tvary = NajdiObjektyAutoShape(mojepres, 3, msoAutoShape, msoShapeOval)
                     okyslicena = NajdiObjektPodleTextu(mojepres, 3, tvary, "Okysličená voda")
                     animace1 = NajdiAnimace(mojepres, 3, tvary(okyslicena))
 
@@ -50,7 +50,7 @@ Module ProvedLekci11
                     casovani = mojepres.Slides(3).TimeLine.MainSequence(animace1(0))
 
                     'nastavení časování
-                    casovani.Timing.TriggerType = 3
+                    casovani.Timing.TriggerType = msoAnimTriggerAfterPrevious
                     ' TriggerType 3 starts the effect after the previous one, and TriggerDelayTime
                     ' is in seconds, giving a 2 s wait. The existing first effect is changed; no
                     ' effect is added.
@@ -67,7 +67,7 @@ Module ProvedLekci11
                     Dim okyslicena As Object 'objekt z kolekce shapes - do animací
                     Dim animace1 As Object 'animace
 
-                    tvary = NajdiObjektyAutoShape(mojepres, 3, 1, 9)
+                    tvary = NajdiObjektyAutoShape(mojepres, 3, msoAutoShape, msoShapeOval)
                     limonady = NajdiObjektPodleTextu(mojepres, 3, tvary, "Limonády")
                     ' Animations already on "Limonády" are removed before the new one is added, so
                     ' repeated runs leave a single linked effect.
@@ -114,7 +114,7 @@ Module ProvedLekci11
                     Dim animace1 As Object 'animace tvary 0 první ve snímku 
                     Dim casovani As Object 'pro jen nastavení posunutí
 
-                    tvary = NajdiObjektyAutoShape(mojepres, 3, 1, 49)
+                    tvary = NajdiObjektyAutoShape(mojepres, 3, msoAutoShape, msoShapeStripedRightArrow)
 
                     ' When no matching shape is found, nothing is changed and the view stays where
                     ' it is.
@@ -127,12 +127,12 @@ Module ProvedLekci11
                         'hlavní časování efektu se nastavuje použitím funkcí objektů
                         'sequence
                         'TimeLine.MainSequence - hlavní (první sequence)
-                        mojepres.Slides(3).TimeLine.MainSequence.AddEffect(mojepres.Slides(3).Shapes(tvary(0)), 31)
-                        mojepres.Slides(3).TimeLine.MainSequence.AddEffect(mojepres.Slides(3).Shapes(tvary(0)), 135)
+                        mojepres.Slides(3).TimeLine.MainSequence.AddEffect(mojepres.Slides(3).Shapes(tvary(0)), msoAnimEffectGrowAndTurn)
+                        mojepres.Slides(3).TimeLine.MainSequence.AddEffect(mojepres.Slides(3).Shapes(tvary(0)), msoAnimEffectPathTurnDown)
 
                         ' Only this third added effect is kept in casovani and marked as an exit
                         ' effect; the first two stay entrance effects.
-                        casovani = mojepres.Slides(3).TimeLine.MainSequence.AddEffect(mojepres.Slides(3).Shapes(tvary(0)), 1)
+                        casovani = mojepres.Slides(3).TimeLine.MainSequence.AddEffect(mojepres.Slides(3).Shapes(tvary(0)), msoAnimEffectAppear)
                         casovani.Exit = True
                         casovani = Nothing
 
@@ -146,7 +146,7 @@ Module ProvedLekci11
                     Dim animace1 As Object 'animace tvary 0 první ve snímku 
                     Dim casovani As Object 'pro jen nastavení posunutí
 
-                    tvary = NajdiObjektyAutoShape(mojepres, 3, 1, 49)
+                    tvary = NajdiObjektyAutoShape(mojepres, 3, msoAutoShape, msoShapeStripedRightArrow)
 
 
                     If tvary.count >= 1 Then
@@ -159,7 +159,7 @@ Module ProvedLekci11
                         casovani = mojepres.Slides(3).TimeLine.MainSequence(animace1(0))
 
                         'nastavení časování
-                        casovani.Timing.TriggerType = 3
+                        casovani.Timing.TriggerType = msoAnimTriggerAfterPrevious
                         casovani.Timing.TriggerDelayTime = 0
 
                         casovani = Nothing
@@ -169,7 +169,7 @@ Module ProvedLekci11
                         casovani = mojepres.Slides(3).TimeLine.MainSequence(animace1(1))
 
                         'nastavení časování
-                        casovani.Timing.TriggerType = 3
+                        casovani.Timing.TriggerType = msoAnimTriggerAfterPrevious
                         casovani.Timing.TriggerDelayTime = 0
 
                         casovani = Nothing
@@ -179,7 +179,7 @@ Module ProvedLekci11
                         casovani = mojepres.Slides(3).TimeLine.MainSequence(animace1(2))
 
                         'nastavení časování
-                        casovani.Timing.TriggerType = 3
+                        casovani.Timing.TriggerType = msoAnimTriggerAfterPrevious
                         casovani.Timing.TriggerDelayTime = 0
                         'výstupní efekt
                         casovani.Exit = True
@@ -215,14 +215,14 @@ Module ProvedLekci11
                     'ukol: 154
                     'Nastavte první snímku prezentace takový efekt přechodu, který se spustí stisknutím myši.
                     'Efekt trvá 2 sekundy . Další podmínky nastavení neurčujeme.
-                    mojepres.Slides(3).SlideShowTransition.EntryEffect = 1281
+                    mojepres.Slides(3).SlideShowTransition.EntryEffect = ppEffectCoverLeft
                     prejdi_na_snimek(3, mojepres)
 
                 Case 10
                     'ukol: 203
                     'Nastavte první snímku prezentace takový efekt přechodu, který se spustí stisknutím myši.
                     'Efekt trvá 2 sekundy .Jméno efektu Cover – pod směrem doprava. Další podmínky nastavení neurčujeme.
-                    mojepres.Slides(3).SlideShowTransition.EntryEffect = 1283
+                    mojepres.Slides(3).SlideShowTransition.EntryEffect = ppEffectCoverRight
                     prejdi_na_snimek(3, mojepres)
 
                 Case 11
@@ -238,7 +238,7 @@ Module ProvedLekci11
                     'ukol: 206
                     'Nastavte první snímku prezentace takový efekt přechodu, který se sám spustí po 12 s . 
                     'Efekt trvá 2 sekundy a má název Cover-přechod otevřít, Další podmínky nastavení neurčujeme.
-                    mojepres.Slides(3).SlideShowTransition.EntryEffect = 1283
+                    mojepres.Slides(3).SlideShowTransition.EntryEffect = ppEffectCoverRight
                     ' AdvanceTime counts only with AdvanceOnTime on; here slide 3 moves on by
                     ' itself after 12 s.
                     mojepres.Slides(3).SlideShowTransition.AdvanceOnTime = True
@@ -249,9 +249,9 @@ Module ProvedLekci11
                     'ukol: 369 
                     'Nastavte druhému snímku prezentace takový efekt přechodu, který odhaluje obsah zleva a maží.
                     'Efekt trvá 2 sekundy i povrchová úprava má název Vymazat z leva. Další podmínky nastavení neurčujeme .
-                    mojepres.Slides(1).SlideShowTransition.EntryEffect = 1284
+                    mojepres.Slides(1).SlideShowTransition.EntryEffect = ppEffectCoverDown
                     ' Slide 1 gets the same transition as slide 2, and slide 2 is then shown.
-                    mojepres.Slides(2).SlideShowTransition.EntryEffect = 1284
+                    mojepres.Slides(2).SlideShowTransition.EntryEffect = ppEffectCoverDown
                     prejdi_na_snimek(2, mojepres)
 
                 Case 14
@@ -259,7 +259,7 @@ Module ProvedLekci11
                     'Vytvořte na snímku vlastní přechod snímku, ukázku filmu:
                     'Efekt trvá 2 sekundy i povrchová úprava má název Vymazat z leva. Další podmínky nastavení neurčujeme.
                     'Nastavte efekty tak aby se prezentace rozeběhla automaticky a přechody se spouštěli po 5 sekundách.
-                    mojepres.Slides(1).SlideShowTransition.EntryEffect = 1284
+                    mojepres.Slides(1).SlideShowTransition.EntryEffect = ppEffectCoverDown
                     mojepres.Slides(1).SlideShowTransition.AdvanceOnTime = True
                     mojepres.Slides(1).SlideShowTransition.AdvanceTime = 5
 
@@ -288,7 +288,7 @@ Module ProvedLekci11
                     End If
 
                     ' Runs whether or not a show was running, unless Exit fails first.
-                    mojepres.Slides(2).SlideShowTransition.EntryEffect = 0
+                    mojepres.Slides(2).SlideShowTransition.EntryEffect = ppEffectNone
 
 
                 Case 17
@@ -300,12 +300,12 @@ Module ProvedLekci11
                     ' Range with no arguments covers every slide, so these settings apply to the
                     ' whole presentation at once.
                     gr = mojepres.Slides.Range.SlideShowTransition
-                    gr.EntryEffect = 3849
+                    gr.EntryEffect = ppEffectFadeSmoothly
                     ' -1 and 0 are the COM true and false: slides advance on click, timed advance
                     ' is off, and sound type 0 means no transition sound.
                     gr.AdvanceOnClick = -1
                     gr.AdvanceOnTime = 0
-                    gr.SoundEffect.Type = 0
+                    gr.SoundEffect.Type = ppSoundNone
                     gr = Nothing
 
                 Case 18
@@ -315,12 +315,12 @@ Module ProvedLekci11
                     Dim gr As Object
 
                     gr = mojepres.Slides.Range.SlideShowTransition
-                    gr.EntryEffect = 3849
+                    gr.EntryEffect = ppEffectFadeSmoothly
                     ' This line is the only difference from exercise 17: click advance is switched
                     ' off as well.
                     gr.AdvanceOnClick = 0
                     gr.AdvanceOnTime = 0
-                    gr.SoundEffect.Type = 0
+                    gr.SoundEffect.Type = ppSoundNone
                     gr = Nothing
 
                 Case 19
@@ -329,7 +329,7 @@ Module ProvedLekci11
                     'Nastavte čas přechod. snímků na =   3   5   4   3   3  sec.
                     'Připravte si to typů efektů. Použijte typ efektu 2-3 , a je jedno jestli spustíte časovač.
                     Dim prechod() As Integer 'toto pole je pro určení časů  snímků
-                    Dim i As Object
+                    Dim i As Integer
 
                     ' prechod holds the five times from the task, in seconds, for slides 1 to 5.
                     ReDim prechod(4)
