@@ -17,7 +17,7 @@ Module KontrolaLekce10
                 Case 1
                     'nadpis typu Hyperlink
 
-                    If OverHyperlinkSubAddress(mojepres, 1, mojepres.Slides(2).SlideID & ",2", mojepres.Slides(1).Shapes(2).TextFrame.TextRange.Lines(1).text) And mojepres.Slides(1).Shapes(2).TextFrame.TextRange.Lines(1).ActionSettings(1).Action <> 0 Then
+                    If OverHyperlinkSubAddress(mojepres, 1, mojepres.Slides(2).SlideID & ",2", mojepres.Slides(1).Shapes(2).TextFrame.TextRange.Lines(1).text) And mojepres.Slides(1).Shapes(2).TextFrame.TextRange.Lines(1).ActionSettings(1).Action <> ppActionNone Then
                         Vysledek = "Ano"
                     End If
 
@@ -25,7 +25,7 @@ Module KontrolaLekce10
                 Case 2
                     'nadpis typu Hyperlink
 
-                    If OverHyperlinkSubAddress(mojepres, 1, mojepres.Slides(4).SlideID & ",4", mojepres.Slides(1).Shapes(2).TextFrame.TextRange.Lines(2).text) And mojepres.Slides(1).Shapes(2).TextFrame.TextRange.Lines(2).ActionSettings(1).Action <> 0 Then
+                    If OverHyperlinkSubAddress(mojepres, 1, mojepres.Slides(4).SlideID & ",4", mojepres.Slides(1).Shapes(2).TextFrame.TextRange.Lines(2).text) And mojepres.Slides(1).Shapes(2).TextFrame.TextRange.Lines(2).ActionSettings(1).Action <> ppActionNone Then
                         Vysledek = "Ano"
                     End If
 
@@ -33,7 +33,7 @@ Module KontrolaLekce10
                 Case 3
                     'nadpis typu Hyperlink
 
-                    If OverHyperlinkSubAddress(mojepres, 1, mojepres.Slides(5).SlideID & ",5", mojepres.Slides(1).Shapes(2).TextFrame.TextRange.Lines(3).text) And mojepres.Slides(1).Shapes(2).TextFrame.TextRange.Lines(3).ActionSettings(1).Action <> 0 Then
+                    If OverHyperlinkSubAddress(mojepres, 1, mojepres.Slides(5).SlideID & ",5", mojepres.Slides(1).Shapes(2).TextFrame.TextRange.Lines(3).text) And mojepres.Slides(1).Shapes(2).TextFrame.TextRange.Lines(3).ActionSettings(1).Action <> ppActionNone Then
                         Vysledek = "Ano"
                     End If
 
@@ -53,7 +53,7 @@ Module KontrolaLekce10
 
                     ' This passes only once the hyperlink on the first line has been removed
                     ' again.
-                    If mojepres.Slides(1).Shapes(2).TextFrame.TextRange.Lines(1).ActionSettings(1).Action = 0 Then
+                    If mojepres.Slides(1).Shapes(2).TextFrame.TextRange.Lines(1).ActionSettings(1).Action = ppActionNone Then
                         Vysledek = "Ano"
                     End If
 
@@ -71,21 +71,21 @@ Module KontrolaLekce10
                 Case 8
 
 
-                    Dim textova_pole = NajdiObjekty(mojepres, 1, 17)
+                    Dim textova_pole = NajdiObjekty(mojepres, 1, msoTextBox)
                     Dim firma = NajdiObjektPodleTextu(mojepres, 1, textova_pole, "Sodovkárny a.s.")
 
-                    If OverHyperlinkAddress(mojepres, 1, "http://www.firma.example", mojepres.Slides(1).shapes(textova_pole(firma)).TextFrame.TextRange.text) And (mojepres.Slides(1).shapes(textova_pole(firma)).TextFrame.TextRange.words(1).ActionSettings(1).Action <> 0) Then
+                    If OverHyperlinkAddress(mojepres, 1, "http://www.firma.example", mojepres.Slides(1).shapes(textova_pole(firma)).TextFrame.TextRange.text) And (mojepres.Slides(1).shapes(textova_pole(firma)).TextFrame.TextRange.words(1).ActionSettings(1).Action <> ppActionNone) Then
                         Vysledek = "Ano"
                     End If
 
 
                 Case 9
 
-                    Dim textova_pole = NajdiObjekty(mojepres, 1, 17)
+                    Dim textova_pole = NajdiObjekty(mojepres, 1, msoTextBox)
 
 
                     Dim email = NajdiObjektPodleTextu(mojepres, 1, textova_pole, "info@firma.example")
-                    If OverHyperlinkAddress(mojepres, 1, "info@firma.example", mojepres.Slides(1).shapes(textova_pole(email)).TextFrame.TextRange.text) And (mojepres.Slides(1).shapes(textova_pole(email)).TextFrame.TextRange.words(1).ActionSettings(1).Action <> 0) Then
+                    If OverHyperlinkAddress(mojepres, 1, "info@firma.example", mojepres.Slides(1).shapes(textova_pole(email)).TextFrame.TextRange.text) And (mojepres.Slides(1).shapes(textova_pole(email)).TextFrame.TextRange.words(1).ActionSettings(1).Action <> ppActionNone) Then
                         Vysledek = "Ano"
                     End If
 
@@ -93,7 +93,7 @@ Module KontrolaLekce10
                 Case 10
 
                     ' ShowType must equal exactly 3.
-                    If mojepres.SlideShowSettings.ShowType = 3 Then
+                    If mojepres.SlideShowSettings.ShowType = ppShowTypeKiosk Then
                         Vysledek = "Ano"
                     End If
 
@@ -117,14 +117,14 @@ Module KontrolaLekce10
 
 
                 Case 13
-                    Dim tlacitka = NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 126)
+                    Dim tlacitka = NajdiObjektyAutoShapeInSlideMaster(mojepres, msoAutoShape, msoShapeActionButtonHome)
 
 
                     ' Exactly one such button on the master is required; a duplicate fails the
                     ' task.
                     If tlacitka.count = 1 Then
                         ' Action 3 is PowerPoint's ppActionFirstSlide.
-                        If mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).ActionSettings(1).Action = 3 Then
+                        If mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).ActionSettings(1).Action = ppActionFirstSlide Then
 
                             Vysledek = "Ano"
                         End If
@@ -133,7 +133,7 @@ Module KontrolaLekce10
 
                 Case 14
 
-                    Dim tlacitka = NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 126)
+                    Dim tlacitka = NajdiObjektyAutoShapeInSlideMaster(mojepres, msoAutoShape, msoShapeActionButtonHome)
                     If tlacitka.count = 1 Then
 
                         ' Rounding width times 10 to 425 accepts only widths strictly between
@@ -145,17 +145,17 @@ Module KontrolaLekce10
                         End If
                     End If
                 Case 15
-                    Dim tlacitka = NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 130)
+                    Dim tlacitka = NajdiObjektyAutoShapeInSlideMaster(mojepres, msoAutoShape, msoShapeActionButtonForwardorNext)
                     If tlacitka.count = 1 Then
 
                         ' Action 1 is ppActionNextSlide.
-                        If mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).ActionSettings(1).Action = 1 Then
+                        If mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).ActionSettings(1).Action = ppActionNextSlide Then
 
                             Vysledek = "Ano"
                         End If
                     End If
                 Case 16
-                    Dim tlacitka = NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 130)
+                    Dim tlacitka = NajdiObjektyAutoShapeInSlideMaster(mojepres, msoAutoShape, msoShapeActionButtonForwardorNext)
                     If tlacitka.count = 1 Then
                         If Math.Round(mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).width * 10) = 425 And Math.Round(mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).height * 10) = 425 And mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).top < 84 Then
 
@@ -163,11 +163,11 @@ Module KontrolaLekce10
                         End If
                     End If
                 Case 17
-                    Dim tlacitka = NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 125)
+                    Dim tlacitka = NajdiObjektyAutoShapeInSlideMaster(mojepres, msoAutoShape, msoShapeActionButtonCustom)
                     If tlacitka.count = 1 Then
 
                         ' Action 6 is ppActionEndShow.
-                        If mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).ActionSettings(1).Action = 6 Then
+                        If mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).ActionSettings(1).Action = ppActionEndShow Then
 
 
                             If Porovnej(mojepres.Designs(1).SlideMaster.shapes(tlacitka(0)).TextFrame.TextRange.Text, "Konec") Then Vysledek = "Ano"
@@ -176,7 +176,7 @@ Module KontrolaLekce10
                     End If
 
                 Case 18
-                    Dim tlacitka = NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 125)
+                    Dim tlacitka = NajdiObjektyAutoShapeInSlideMaster(mojepres, msoAutoShape, msoShapeActionButtonCustom)
                     If tlacitka.count = 1 Then
                         ' The width is checked against 73.7 points and the height against 42.5
                         ' points, with the same rounding.
@@ -186,7 +186,7 @@ Module KontrolaLekce10
                         End If
                     End If
                 Case 19
-                    Dim obrazky = NajdiObjektyInSlideMaster(mojepres, 13)
+                    Dim obrazky = NajdiObjektyInSlideMaster(mojepres, msoPicture)
                     If obrazky.count > 0 Then
 
                         Dim actSetting = mojepres.Designs(1).SlideMaster.Shapes(obrazky(0)).ActionSettings(1)
