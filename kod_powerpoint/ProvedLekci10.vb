@@ -120,26 +120,26 @@ Module ProvedLekci10
                 Case 13
                     'Kalendář v Master slide  (pokud neexistuje, je nutné vytvořit)
                     Dim id As Object
-                    id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 126)
+                    id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, msoAutoShape, msoShapeActionButtonHome)
                     If id.count < 1 Then
-                        mojepres.Designs(1).SlideMaster.Shapes.AddShape(126, 324, 252, 82, 82)
+                        mojepres.Designs(1).SlideMaster.Shapes.AddShape(msoShapeActionButtonHome, 324, 252, 82, 82)
                         ' The list is read again after AddShape because the earlier search found
                         ' nothing, so id(0) would not exist.
-                        id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 126)
+                        id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, msoAutoShape, msoShapeActionButtonHome)
                     ElseIf id.count > 1 Then
-                        Funkce.UpravPocetObjektuAutoShapeInSlideMaster(mojepres, 1, 1, 126)
+                        Funkce.UpravPocetObjektuAutoShapeInSlideMaster(mojepres, 1, msoAutoShape, msoShapeActionButtonHome)
                     End If
                     ' Action 3 jumps to the first slide; sound type 0 plays no sound.
-                    mojepres.Designs(1).SlideMaster.shapes(id(0)).ActionSettings(1).Action = 3
+                    mojepres.Designs(1).SlideMaster.shapes(id(0)).ActionSettings(1).Action = ppActionFirstSlide
                     mojepres.Designs(1).SlideMaster.shapes(id(0)).ActionSettings(1).SoundEffect.Type = 0
                     mojepres.Designs(1).SlideMaster.shapes(id(0)).ActionSettings(1).AnimateAction = True
                 Case 14
                     'Změna velikostí na daný rozměr Kalendáře
                     Dim id As Object
-                    id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 126)
+                    id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, msoAutoShape, msoShapeActionButtonHome)
                     If id.count <> 1 Then
                         Proved11(13, mojepres)
-                        id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 126)
+                        id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, msoAutoShape, msoShapeActionButtonHome)
                     End If
                     ' 42.51968 points is 1.5 cm (42.51968 / 28.3465).
                     mojepres.Designs(1).SlideMaster.shapes(id(0)).width = 42.51968
@@ -150,24 +150,24 @@ Module ProvedLekci10
                 Case 15
                     'Vložení efektu pro zobrazení aktuálního datumu v Master slide (pokud neexistuje, je nutné vytvořit)
                     Dim id As Object
-                    id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 130)
+                    id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, msoAutoShape, msoShapeActionButtonForwardorNext)
                     If id.count < 1 Then
-                        mojepres.Designs(1).SlideMaster.Shapes.AddShape(130, 324, 252, 82, 82)
-                        id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 130)
+                        mojepres.Designs(1).SlideMaster.Shapes.AddShape(msoShapeActionButtonForwardorNext, 324, 252, 82, 82)
+                        id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, msoAutoShape, msoShapeActionButtonForwardorNext)
                     ElseIf id.count > 1 Then
-                        Funkce.UpravPocetObjektuAutoShapeInSlideMaster(mojepres, 1, 1, 130)
+                        Funkce.UpravPocetObjektuAutoShapeInSlideMaster(mojepres, 1, msoAutoShape, msoShapeActionButtonForwardorNext)
                     End If
                     ' Action 1 moves to the next slide.
-                    mojepres.Designs(1).SlideMaster.shapes(id(0)).ActionSettings(1).Action = 1
+                    mojepres.Designs(1).SlideMaster.shapes(id(0)).ActionSettings(1).Action = ppActionNextSlide
                     mojepres.Designs(1).SlideMaster.shapes(id(0)).ActionSettings(1).SoundEffect.Type = 0
                     mojepres.Designs(1).SlideMaster.shapes(id(0)).ActionSettings(1).AnimateAction = True
                 Case 16
                     'Změna velikostí na daný rozměr Efekt pro zobrazení aktuální datum
                     Dim id As Object
-                    id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 130)
+                    id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, msoAutoShape, msoShapeActionButtonForwardorNext)
                     If id.count <> 1 Then
                         Proved11(15, mojepres)
-                        id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 130)
+                        id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, msoAutoShape, msoShapeActionButtonForwardorNext)
                     End If
                     mojepres.Designs(1).SlideMaster.shapes(id(0)).width = 42.51968
                     mojepres.Designs(1).SlideMaster.shapes(id(0)).height = 42.51968
@@ -178,25 +178,25 @@ Module ProvedLekci10
                 Case 17
                     'Vložení navigačního prvku pro ukončení v Master slide  (pokud neexistuje, je nutné vytvořit)
                     Dim id As Object
-                    id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 125)
+                    id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, msoAutoShape, msoShapeActionButtonCustom)
                     If id.count < 1 Then
-                        mojepres.Designs(1).SlideMaster.Shapes.AddShape(125, 324, 252, 82, 82)
-                        id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 125)
+                        mojepres.Designs(1).SlideMaster.Shapes.AddShape(msoShapeActionButtonCustom, 324, 252, 82, 82)
+                        id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, msoAutoShape, msoShapeActionButtonCustom)
                     ElseIf id.count > 1 Then
-                        Funkce.UpravPocetObjektuAutoShapeInSlideMaster(mojepres, 1, 1, 125)
+                        Funkce.UpravPocetObjektuAutoShapeInSlideMaster(mojepres, 1, msoAutoShape, msoShapeActionButtonCustom)
                     End If
                     ' Action 6 ends the slide show.
-                    mojepres.Designs(1).SlideMaster.shapes(id(0)).ActionSettings(1).Action = 6
+                    mojepres.Designs(1).SlideMaster.shapes(id(0)).ActionSettings(1).Action = ppActionEndShow
                     mojepres.Designs(1).SlideMaster.shapes(id(0)).ActionSettings(1).SoundEffect.Type = 0
                     mojepres.Designs(1).SlideMaster.shapes(id(0)).ActionSettings(1).AnimateAction = True
                     mojepres.Designs(1).SlideMaster.shapes(id(0)).TextFrame.TextRange.Text = "Konec"
                 Case 18
                     'Změna velikostí na daný rozměr pro navigační prvek pro ukončení
                     Dim id As Object
-                    id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 125)
+                    id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, msoAutoShape, msoShapeActionButtonCustom)
                     If id.count <> 1 Then
                         Proved11(15, mojepres)
-                        id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, 1, 125)
+                        id = Funkce.NajdiObjektyAutoShapeInSlideMaster(mojepres, msoAutoShape, msoShapeActionButtonCustom)
                     End If
                     ' 73.70079 points is 2.6 cm wide; the height stays 1.5 cm, matching the other
                     ' buttons.
